@@ -1,0 +1,172 @@
+''' <summary>
+''' Order sheet screen. mobjOrderSheets supplies the sheet list and display filters; mobjSheet holds
+''' the sheet shown in dgOS.
+''' </summary>
+Public Class frmCALRODOROrderSheet
+
+    Private mstrError As String = ""
+    Private mstrMessage As String = ""
+    Private mobjOrderSheets As clsDOOrderSheets
+    Private mobjSheet As clsDOOrderSheet
+
+    Private Sub frmCALRODOROrderSheet_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        Try
+            LoadUI()
+        Catch ex As Exception
+            mstrError = ex.Message
+            MsgBox(mstrError)
+        End Try
+    End Sub
+    Private Sub LoadUI()
+        Try
+            If Not mobjOrderSheets Is Nothing Then
+                mobjOrderSheets = Nothing
+            End If
+            mobjOrderSheets = New clsDOOrderSheets
+            mobjOrderSheets.Init()
+
+            lblOSPath.Text = "Order Sheet Path: " & mobjOrderSheets.strPath
+            lblOSCustomer.Text = "Customer: " & mobjOrderSheets.strCustomer
+
+            If mobjOrderSheets.dtDisplay.Rows.Count > 0 Then
+                cboOSDisplay.DataSource = mobjOrderSheets.dtDisplay
+                cboOSDisplay.DisplayMember = "Name"
+            End If
+            ' Display filters are bound before the sheets load, because selecting the first sheet
+            ' runs FilterGrid, which reads cboOSDisplay.Text.
+            LoadSheets()
+
+        Catch ex As Exception
+            mstrError = ex.Message
+            MsgBox(mstrError, MsgBoxStyle.OkCancel)
+        End Try
+        Exit Sub
+    End Sub
+    Private Sub LoadSheets()
+        Try
+            mobjOrderSheets.LoadSheets()
+            cboOrderSheet.DataSource = mobjOrderSheets.dtSheets
+            cboOrderSheet.DisplayMember = "Name"
+            ' Setting index 0 raises SelectedIndexChanged, which loads the first sheet into the
+            ' grid.
+            If cboOrderSheet.Items.Count > 0 Then cboOrderSheet.SelectedIndex = 0
+        Catch ex As Exception
+            mstrError = ex.Message
+            MsgBox(mstrError, MsgBoxStyle.OkCancel)
+        End Try
+    End Sub
+    Private Sub LoadGrid(ByVal pstrSheetName As String)
+        Try
+            If Not mobjSheet Is Nothing Then mobjSheet = Nothing
+            mobjSheet = New clsDOOrderSheet
+            ' The previous sheet object is replaced, so unsaved grid edits on it are dropped.
+            mobjSheet = mobjOrderSheets.LoadSheet(pstrSheetName)
+            FilterGrid()
+        Catch ex As Exception
+            mstrError = ex.Message
+            MsgBox(mstrError, MsgBoxStyle.OkCancel)
+        End Try
+    End Sub
+    Private Sub FilterGrid()
+        Try
+            ' The first three letters of the display name pick the filter. Substring throws when
+            ' the text is shorter than three characters, for example when nothing is selected.
+            Dim strFilter As String = cboOSDisplay.Text.Substring(0, 3)
+            Select Case strFilter
+                Case "ALL"
+                    ' Only ALL and unknown codes bind the sheet table itself.
+                    dgOS.DataSource = mobjSheet.dtSheet
+                Case "CUR"
+                    ' CopyToDataTable gives a detached copy, so edits in a filtered view change
+                    ' the copy, and Save gets that copy. It throws when no row matches, leaving
+                    ' the previous grid in place.
+                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0").CopyToDataTable
+                Case "DIS"
+                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV = 0 AND LYRQTY > 0 ").CopyToDataTable
+                Case "NEW"
+                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0 AND LYRQTY = 0 ").CopyToDataTable
+                Case "SBL"
+                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0 AND MINQTY = MAXQTY").CopyToDataTable
+                Case "INC"
+                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0 AND LYRQTY > 0 AND LYRQTY < YTDQTY").CopyToDataTable
+                Case "DEC"
+                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0 AND LYRQTY > 0 AND LYRQTY > YTDQTY").CopyToDataTable
+                Case Else
+                    dgOS.DataSource = mobjSheet.dtSheet
+
+            End Select
+
+        Catch ex As Exception
+            mstrError = ex.Message
+            MsgBox(mstrError, MsgBoxStyle.OkCancel)
+        End Try
+    End Sub
+    Private Sub btnDLSheets_Click(sender As System.Object, e As System.EventArgs) Handles btnDLSheets.Click
+        Try
+            mstrMessage = "Downloading file... please wait."
+            btnDLSheets.Cursor = Cursors.WaitCursor
+
+            If objSettings.ImportOrderSheetsFile(objSettings.strRCVINIFilename, True) = False Then
+                Throw New Exception(objSettings.strError)
+            Else
+                ' The list is reloaded only after a successful import.
+                LoadSheets()
+            End If
+
+            mstrMessage = "Sheets updated."
+
+        Catch ex As Exception
+            mstrError = ex.Message
+            mstrMessage = "Sheets file update failed. " & mstrError
+            ' Failures are logged and kept in mstrMessage, not shown in a message box.
+            objEvents.WriteToLog(500, "Order Sheets Update : " & mstrError)
+            Exit Try
+        Finally
+            btnDLSheets.Cursor = Cursors.Arrow
+        End Try
+        Exit Sub
+    End Sub
+
+    Private Sub cboOrderSheet_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cboOrderSheet.SelectedIndexChanged
+        Try
+            LoadGrid(cboOrderSheet.Text)
+        Catch ex As Exception
+            mstrError = ex.Message
+            MsgBox(mstrError, MsgBoxStyle.OkCancel)
+        End Try
+    End Sub
+
+    Private Sub cboOSDisplay_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cboOSDisplay.SelectedIndexChanged
+        Try
+            FilterGrid()
+        Catch ex As Exception
+            mstrError = ex.Message
+            MsgBox(mstrError, MsgBoxStyle.OkCancel)
+        End Try
+    End Sub
+
+    Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
+        Dim blResult As Boolean
+
+
+        Try
+
+            btnSave.Cursor = Cursors.WaitCursor
+
+            ' Pushes the cell being edited into the data source so Save sees it.
+            dgOS.CommitEdit(DataGridViewDataErrorContexts.Commit)
+            blResult = mobjSheet.Save(dgOS.DataSource)
+            If Not blResult Then
+                Throw New Exception(objSettings.strError)
+            End If
+
+            mstrMessage = "Saved order sheet. "
+        Catch ex As Exception
+            mstrError = ex.Message
+            MsgBox(mstrError)
+        Finally
+            btnSave.Cursor = Cursors.Arrow
+        End Try
+        Exit Sub
+    End Sub
+End Class
