@@ -574,7 +574,7 @@ Partial Public Class clsCALRODORExpressSettings
                              ByVal psngY As Single, _
                              ByVal psngWidth As Single, _
                              ByVal psngHeight As Single, _
-                             ByVal pstrAlign As String) As Boolean
+                             Optional ByVal pstrAlign As String = "L") As Boolean
 
         Try
 

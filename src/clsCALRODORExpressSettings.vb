@@ -4,7 +4,7 @@ Partial Public Class clsCALRODORExpressSettings
     ''' Field initializers run top to bottom when an instance is created, so every path below that
     ''' is built from mstrCALRODORPath starts from the "C:\CALRODOR" set here.
     ''' </summary>
-    Private mstrCALRODORPath As String = "C:\CALRODOR" 'C:\CALRODOR
+    Private mstrCALRODORPath As String = gstrCALRODORPath 'C:\CALRODOR
     ''' <summary>
     ''' Copied from the global when the instance is created. Changing the global afterwards does not
     ''' update it. mstrAppName below works the same way.
@@ -33,9 +33,9 @@ Partial Public Class clsCALRODORExpressSettings
     ''' Declared without a type, so these are Object fields. The read-only getters return them as
     ''' String.
     ''' </summary>
-    Private mstrPathFileLoadText = "C:\CALRODOR\DEItems.txt"
-    Private mstrPathFileLoadCSV = "C:\CALRODOR\DEItems.csv"
-    Private mstrPathFileLoadOPL9728CSV = "C:\CALRODOR\DATA.TXT"
+    Private mstrPathFileLoadText = gstrCALRODORPath & "\DEItems.txt"
+    Private mstrPathFileLoadCSV = gstrCALRODORPath & "\DEItems.csv"
+    Private mstrPathFileLoadOPL9728CSV = gstrCALRODORPath & "\DATA.TXT"
     Private mstrPathFileLoadCS3070 = "I:\Scanned Barcodes\Barcodes.txt"
 
     Private mblnLogoIconChanged As Boolean = False

@@ -106,7 +106,7 @@ Public Class clsFTPUploadV4
                 ' LogLevel and LogFile are Shared on FTPConnection, so they apply to every
                 ' connection in the process and stay set after this method. When blnWriteToLog is
                 ' False, the previous level and file remain in force.
-                FTPConnection.LogFile = "c:\CALRODOR\4FTPConnectLog.txt"
+                FTPConnection.LogFile = gstrCALRODORPath & "\4FTPConnectLog.txt"
             End If
 
             If objSettings.blnHostUsePassive = True Then
@@ -237,7 +237,7 @@ Public Class clsFTPUploadV4
             If objSettings.blnWriteToLog = True Then
                 '---Enable FTP Debug Log---
                 FTPConnection.LogLevel = EnterpriseDT.Util.Debug.LogLevel.Information
-                FTPConnection.LogFile = "c:\CALRODOR\4FTPUploadLog.txt"
+                FTPConnection.LogFile = gstrCALRODORPath & "\4FTPUploadLog.txt"
             End If
 
             If objSettings.blnHostUsePassive = True Then
@@ -352,7 +352,7 @@ Public Class clsFTPUploadV4
             If objSettings.blnWriteToLog = True Then
                 '---Enable FTP Debug Log---
                 FTPConnection.LogLevel = EnterpriseDT.Util.Debug.LogLevel.Information
-                FTPConnection.LogFile = "c:\CALRODOR\4FTPDownloadLog.txt"
+                FTPConnection.LogFile = gstrCALRODORPath & "\4FTPDownloadLog.txt"
             End If
 
             If objSettings.blnHostUsePassive = True Then
@@ -454,7 +454,7 @@ Public Class clsFTPUploadV4
             If objSettings.blnWriteToLog = True Then
                 '---Enable FTP Debug Log---
                 FTPConnection.LogLevel = EnterpriseDT.Util.Debug.LogLevel.Information
-                FTPConnection.LogFile = "c:\CALRODOR\4FTPUsageLog.txt"
+                FTPConnection.LogFile = gstrCALRODORPath & "\4FTPUsageLog.txt"
             End If
 
             If objSettings.blnHostUsePassive = True Then
@@ -548,7 +548,7 @@ Public Class clsFTPUploadV4
             LoadDataFromUI()
 
             '---print PDF file---
-            If objSettings.ExportToPDF("C:\CALRODOR\Usage.pdf") = False Then
+            If objSettings.ExportToPDF(gstrCALRODORPath & "\Usage.pdf") = False Then
                 mstrMessage &= "Could not export ."
             End If
 
@@ -603,7 +603,7 @@ Public Class clsFTPUploadV4
 
 
             intRow = 0
-            For intCount = 1 To mobjUsers.Count - 1
+            For intCount = 1 To mobjUsers.Count
                 objUser = New clsDOUser
                 Dim strFileName As String = mobjUsers.Item(intCount).mstrRCVFile
                 strLastModified = mobjUsers.Item(intCount).mstrLastMod
@@ -656,7 +656,7 @@ Public Class clsFTPUploadV4
                 If sngTop >= objSettings.objPDF.sngPageHeightAdj Then
                     intPage += 1
                     sngTop = objSettings.objPDF.sngPageTopMargin
-                    objSettings.objPDF.NewPage()
+                    objSettings.objPDFData.NewPage()
                 End If
             Next intCount
 
@@ -720,7 +720,7 @@ Public Class clsFTPUploadV4
             If objSettings.blnWriteToLog = True Then
                 '---Enable FTP Debug Log---
                 FTPConnection.LogLevel = EnterpriseDT.Util.Debug.LogLevel.Information
-                FTPConnection.LogFile = "c:\CALRODOR\4FTPlog.txt"
+                FTPConnection.LogFile = gstrCALRODORPath & "\4FTPlog.txt"
             End If
 
             If objSettings.blnHostUsePassive = True Then
@@ -809,7 +809,7 @@ Public Class clsFTPUploadV4
             LoadDeviceDataFromUI()
 
             '---print PDF file---
-            If objSettings.ExportToPDF("C:\CALRODOR\Device.pdf") = False Then
+            If objSettings.ExportToPDF(gstrCALRODORPath & "\Device.pdf") = False Then
                 mstrMessage &= "Could not export ."
             End If
 
@@ -859,7 +859,7 @@ Public Class clsFTPUploadV4
 
 
             intRow = 0
-            For intCount = 1 To mobjUsers.Count - 1
+            For intCount = 1 To mobjUsers.Count
                 objUser = New clsDOUser
                 Dim strFileName As String = mobjUsers.Item(intCount).mstrRCVFile
                 strLastModified = mobjUsers.Item(intCount).mstrLastMod
@@ -896,7 +896,7 @@ Public Class clsFTPUploadV4
                 If sngTop >= objSettings.objPDF.sngPageHeightAdj Then
                     intPage += 1
                     sngTop = objSettings.objPDF.sngPageTopMargin
-                    objSettings.objPDF.NewPage()
+                    objSettings.objPDFData.NewPage()
                 End If
             Next intCount
 

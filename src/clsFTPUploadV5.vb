@@ -497,7 +497,7 @@ Public Class clsFTPUploadV5
             objSettings.objPDF.SetMargin(0.25, 0.25, 0.25, 0.25, False)
             LoadDataFromUI()
 
-            If Not objSettings.ExportToPDF("C:\CALRODOR\Usage.pdf") Then
+            If Not objSettings.ExportToPDF(gstrCALRODORPath & "\Usage.pdf") Then
                 mstrMessage &= "Could not export ."
             End If
 
@@ -630,7 +630,7 @@ Public Class clsFTPUploadV5
             LoadDeviceDataFromUI()
 
             ' The device report is written to its own fixed file, separate from the usage report.
-            If Not objSettings.ExportToPDF("C:\CALRODOR\Device.pdf") Then
+            If Not objSettings.ExportToPDF(gstrCALRODORPath & "\Device.pdf") Then
                 mstrMessage &= "Could not export ."
             End If
 

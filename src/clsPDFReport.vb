@@ -107,7 +107,7 @@ Public Class clsPDFReport
     ''' Parameters come in the order right, left, top, bottom. pblnPrint makes NewPage outline the
     ''' margins in yellow.
     ''' </summary>
-    Public Function SetMargin(ByVal psngRight As Single, ByVal psngLeft As Single, ByVal psngTop As Single, ByVal psngBottom As Single, ByVal pblnPrint As Boolean) As Boolean
+    Public Function SetMargin(ByVal psngRight As Single, ByVal psngLeft As Single, ByVal psngTop As Single, ByVal psngBottom As Single, Optional ByVal pblnPrint As Boolean = False) As Boolean
         Try
             msngLMinches = psngLeft
             msngRMinches = psngRight

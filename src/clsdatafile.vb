@@ -625,7 +625,7 @@ Public Class clsSymbol
                     lngNumBarCodes = modSymbol.csp2GetCodeType( _
                                 strBarcodeBuffer(1), strTimeStamp, Len(strTimeStamp))
 
-                    pstrMessage = strTimeStamp
+                    pstrMessage &= vbNewLine & strTimeStamp
                     ' The barcode text starts with a single space, which separates it in the
                     ' message.
                     strBarCode = " "

@@ -33,7 +33,7 @@ Public Class frmCALRODORCollectDevice
         End Try
     End Sub
 
-    Private Sub frmCALRODORCollectDevice_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
+    Private Sub frmCALRODORCollectDevice_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
             strMessage()
 
@@ -51,7 +51,7 @@ Public Class frmCALRODORCollectDevice
         End Try
     End Sub
 
-    Private Sub frmCALRODORCollectDevice_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub frmCALRODORCollectDevice_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         Try
             strMessage()
 
@@ -476,7 +476,7 @@ Public Class frmCALRODORCollectDevice
 
                 If ind >= 0 And ind2 >= 0 Then
                     lbxCommMessages.Items.Add("")
-                    lbxCommMessages.Items.Add(strData.Substring(ind, ind2))
+                    lbxCommMessages.Items.Add(strData.Substring(ind, ind2 - ind))
                 Else
                     lbxCommMessages.Items.Add(strData)
                 End If

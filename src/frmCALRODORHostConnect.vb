@@ -41,7 +41,7 @@ Public Class frmCALRODORHostConnect
         End Try
     End Sub
 
-    Private Sub frmCALRODORHostConnect_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
+    Private Sub frmCALRODORHostConnect_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
             Call strMessage("")
 
@@ -60,7 +60,7 @@ Public Class frmCALRODORHostConnect
         End Try
     End Sub
 
-    Private Sub frmCALRODORHostConnect_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub frmCALRODORHostConnect_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         Try
 
             Call strMessage("")

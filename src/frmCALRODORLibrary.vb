@@ -53,7 +53,7 @@ Public Class frmCALRODORLibrary
 #End Region
 
 #Region "ENTER / LEAVE"
-    Private Sub frmCALRODORLibrary_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
+    Private Sub frmCALRODORLibrary_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
             LoadUI()
         Catch ex As Exception
@@ -63,7 +63,7 @@ Public Class frmCALRODORLibrary
     End Sub
 #End Region
 
-    Private Sub frmCALRODORLibrary_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub frmCALRODORLibrary_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         Try
             frmDACmain.ViewSummary()
         Catch ex As Exception

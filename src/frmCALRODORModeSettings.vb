@@ -34,7 +34,7 @@ Public Class frmCALRODORModeSettings
     ''' Reloads from stored settings every time the form is entered, not just once, so any on-screen
     ''' values are replaced; Leave offers to save them first.
     ''' </summary>
-    Private Sub frmCALRODORModeSettings_Enter(sender As Object, e As System.EventArgs) Handles Me.Enter
+    Private Sub frmCALRODORModeSettings_Enter(sender As Object, e As System.EventArgs) Handles Me.Activated
         Try
             'clear out the hourglass set by form-level event Enter()
             strMessage("")
@@ -45,7 +45,7 @@ Public Class frmCALRODORModeSettings
             strMessageBox(mstrError, 1)
         End Try
     End Sub
-    Private Sub frmCALRODORModeSettings_Leave(sender As Object, e As System.EventArgs) Handles Me.Leave
+    Private Sub frmCALRODORModeSettings_Leave(sender As Object, e As System.EventArgs) Handles Me.Deactivate
         Dim intResult As MsgBoxResult
 
         Try

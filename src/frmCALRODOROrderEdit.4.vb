@@ -366,7 +366,7 @@ Partial Public Class frmCALRODOROrderEdit
             lngRetCode = -1
             ' The path is fixed here; it does not come from settings. Return codes have the same
             ' meanings as for the scanner: 1 means the file is missing and 2 means it is empty.
-            strPathName = "C:\CALRODOR"
+            strPathName = gstrCALRODORPath
             strFileName = "DEItems.txt"
 
             strMessage("", 0)
@@ -416,7 +416,7 @@ Partial Public Class frmCALRODOROrderEdit
             lngRetCode = -1
             ' The path is fixed here; it does not come from settings. The return codes are the
             ' same as for the text file.
-            strPathName = "C:\CALRODOR"
+            strPathName = gstrCALRODORPath
             strFileName = "DEItems.csv"
 
             strMessage("", 0)

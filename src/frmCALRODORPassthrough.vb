@@ -37,7 +37,7 @@ Public Class frmCALRODORPassthrough
     ''' Salesman mode disables retrieval and hides the order panel. Customer mode loads customer,
     ''' UPC and item data on every entry.
     ''' </summary>
-    Private Sub frmCALRODORPassthrough_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
+    Private Sub frmCALRODORPassthrough_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Try
             If objSettings.blnSalesmanMode Then
                 strMessage("Pass-through is only available in Customer Mode.")
@@ -52,7 +52,7 @@ Public Class frmCALRODORPassthrough
         End Try
     End Sub
 
-    Private Sub frmCALRODORPassthrough_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Leave
+    Private Sub frmCALRODORPassthrough_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
         Try
             strMessage("")
             ' The main window shows history only after a successful retrieve on this form.
@@ -266,7 +266,7 @@ Public Class frmCALRODORPassthrough
                 lngRCode = 0
             Else
                 lbxCommMessages.Items.Add("READING SCANNER INPUT")
-                mclsBarCodes = getBarcodes(mlngCommPort, lngRCode)
+                mclsBarCodes = modOpticon.getBarcodes(mlngCommPort, lngRCode)
                 lbxCommMessages.Items.Add("...DATA: " & mclsBarCodes.barCodes.Count.ToString & " UPCs.")
             End If
 
@@ -317,7 +317,7 @@ Public Class frmCALRODORPassthrough
         Dim intPieceCount As Integer
         Dim i As Integer
         Try
-            strFullPath = "C:\CALRODOR"
+            strFullPath = gstrCALRODORPath
             strFile = "DEItems.txt"
 
             strMessage("")
@@ -379,7 +379,7 @@ Public Class frmCALRODORPassthrough
         Dim intPieceCount As Integer
         Dim i As Integer
         Try
-            strFullPath = "C:\CALRODOR"
+            strFullPath = gstrCALRODORPath
             strFile = "DEItems.csv"
 
             strMessage("")

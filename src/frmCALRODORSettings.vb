@@ -99,7 +99,7 @@ Public Class frmCALRODORSettings
     ''' </summary>
     Private Sub LoadMain()
         Try
-            Dim frm As New frmDACmain
+            Dim frm As frmDACmain = My.Forms.frmDACmain
             frm.ShowDialog()
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
@@ -350,9 +350,9 @@ Public Class frmCALRODORSettings
                     objSettings.strHostFTPSite = "ftp.beta.example"
                     objSettings.strHostUsername = strSSO(0).Trim()
                     objSettings.strHostPassword = strSSO(1).Trim()
-                    objSettings.strLocalExportPath = "C:\CALRODOR\OrdersToExport"
-                    objSettings.strLocalImportPath = "C:\CALRODOR\FilesToImport"
-                    objSettings.strLocalSavePath = "C:\CALRODOR\SavedOrders"
+                    objSettings.strLocalExportPath = gstrCALRODORPath & "\OrdersToExport"
+                    objSettings.strLocalImportPath = gstrCALRODORPath & "\FilesToImport"
+                    objSettings.strLocalSavePath = gstrCALRODORPath & "\SavedOrders"
                     'This is private
                     objSettings.SaveHostConnectSettings()
                 End If

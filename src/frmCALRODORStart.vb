@@ -113,12 +113,12 @@ Public Class frmCALRODORStart
             End If
             ' In the Telxon branch, the import timer and the auto-load box keep their designer
             ' defaults (disabled and hidden).
-            If objSettings.intScanType = modDACglobals.enumScanType.Text Then
+            If objSettings.intScanType = modDACglobals.enumScanType.inteTextFile Then
                 tmrTickerLoad.Interval = 10000
                 tmrTickerLoad.Enabled = True
                 chkAutoLoad.Visible = True
                 btnTelxon.Visible = False
-            ElseIf objSettings.intScanType = modDACglobals.enumScanType.Telxon Then
+            ElseIf objSettings.intScanType = modDACglobals.enumScanType.inteTelxon Then
                 btnTelxon.Visible = True
             Else
                 tmrTickerLoad.Enabled = False
@@ -141,7 +141,7 @@ Public Class frmCALRODORStart
     End Function
 
 
-    Private Sub frmCALRODORStart_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
+    Private Sub frmCALRODORStart_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         Try
 
@@ -310,14 +310,14 @@ Public Class frmCALRODORStart
             Else
                 tmrTicker.Enabled = False
             End If
-            If objSettings.intScanType = modDACglobals.enumScanType.Text Then
+            If objSettings.intScanType = modDACglobals.enumScanType.inteTextFile Then
                 tmrTickerLoad.Interval = 10000
                 ' The timer is enabled for the Text scan type without reading chkAutoLoad.
                 ' Unchecking the box therefore lasts only until the next refresh.
                 tmrTickerLoad.Enabled = True
                 chkAutoLoad.Visible = True
                 btnTelxon.Visible = False
-            ElseIf objSettings.intScanType = modDACglobals.enumScanType.Telxon Then
+            ElseIf objSettings.intScanType = modDACglobals.enumScanType.inteTelxon Then
                 tmrTickerLoad.Enabled = False
                 chkAutoLoad.Visible = False
                 btnTelxon.Visible = True
@@ -1667,7 +1667,7 @@ Public Class frmCALRODORStart
 
             Dim blnActive As Boolean = chkAutoLoad.Checked
             ' Set the timer based on a setting from the ini file
-            If objSettings.intScanType = modDACglobals.enumScanType.Text Then
+            If objSettings.intScanType = modDACglobals.enumScanType.inteTextFile Then
                 If blnActive Then
                     tmrTickerLoad.Interval = 10000
                     tmrTickerLoad.Enabled = True

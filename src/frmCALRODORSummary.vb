@@ -63,7 +63,7 @@ Public Class frmCALRODORSummary
     ''' Enter fires each time the form becomes active in its container, so the dates and counts are
     ''' re-read from disk every time.
     ''' </summary>
-    Private Sub frmCALRODORSummary_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
+    Private Sub frmCALRODORSummary_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
             strMessage("")
             RefreshUI()

@@ -51,7 +51,7 @@ Public Class frmCALRODORViewHistory
     ''' <summary>
     ''' The grid is reloaded whenever the form is entered, so files changed elsewhere are picked up.
     ''' </summary>
-    Private Sub frmCALRODORViewHistory_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
+    Private Sub frmCALRODORViewHistory_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
             LoadGrid()
         Catch ex As Exception
@@ -63,7 +63,7 @@ Public Class frmCALRODORViewHistory
     ''' <summary>
     ''' Leaving the form refreshes the main window's summary.
     ''' </summary>
-    Private Sub frmCALRODORViewHistory_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub frmCALRODORViewHistory_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         Try
             frmDACmain.ViewSummary()
         Catch ex As Exception

@@ -35,7 +35,7 @@ Module modCALRODORUtilities
                     objSettings.strMessage = pstrError
                     objSettings.strMessageDetail = strLog
                 Case 2
-                    blnFinished = TestCNNViaFTPv3(pstrError, strLog, pblnQuiet)
+                    blnFinished = TestCNNViaFTPv3(strLog, pstrError, pblnQuiet)
                     objSettings.strMessage = pstrError
                     objSettings.strMessageDetail = strLog
                 Case 3
@@ -221,7 +221,7 @@ Module modCALRODORUtilities
                         objSettings.strHostPassword.ToUpper <> "DACEXP" Then
                         MsgBox("Invalid Upload method, the method can only be used with a CALRODOR server and CALRODOR FTP stie.")
                     Else
-                        blnFinished = UploadViaFTPv3(pstrURI, pstrPathFile, pstrFile, pstrError, strLog, pblnQuiet)
+                        blnFinished = UploadViaFTPv3(pstrURI, pstrPathFile, pstrFile, strLog, pstrError, pblnQuiet)
                     End If
                 Case 3
                     blnFinished = UploadViaFTPv4(pstrURI, pstrPathFile, pstrFile, pstrError, strLog, pblnQuiet)
@@ -419,13 +419,13 @@ Module modCALRODORUtilities
                 Case 3
                     blnFinished = DownloadViaFTPv2(pstrURI, pstrPathFile, pstrFile, pstrError, strLog, pblnQuiet)
                 Case 4
-                    blnFinished = DownloadViaFTPv3(pstrURI, pstrPathFile, pstrFile, pstrError, strLog, pblnQuiet)
+                    blnFinished = DownloadViaFTPv3(pstrURI, pstrPathFile, pstrFile, strLog, pstrError, pblnQuiet)
                 Case 5
-                    blnFinished = DownloadViaFTPv4(pstrURI, pstrPathFile, pstrFile, pstrError, strLog, pblnQuiet)
+                    blnFinished = DownloadViaFTPv4(pstrURI, pstrPathFile, pstrFile, strLog, pstrError, pblnQuiet)
                     objSettings.strMessage = pstrError
                     objSettings.strMessageDetail = strLog
                 Case 6
-                    blnFinished = DownloadViaFTPv5(pstrURI, pstrPathFile, pstrFile, pstrError, strLog, pblnQuiet)
+                    blnFinished = DownloadViaFTPv5(pstrURI, pstrPathFile, pstrFile, strLog, pstrError, pblnQuiet)
                     objSettings.strMessage = pstrError
                     objSettings.strMessageDetail = strLog
                 Case Else

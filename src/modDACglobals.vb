@@ -6,6 +6,10 @@ Module modDACglobals
     Private mstrError As String = ""
     Private mstrMessage As String = ""
     Public gstrInstallPath As String = System.AppDomain.CurrentDomain.BaseDirectory
+    ''' <summary>
+    ''' The data folder: C:\CALRODOR on Windows, the CALRODOR folder of the user's home elsewhere.
+    ''' </summary>
+    Public gstrCALRODORPath As String = If(Path.DirectorySeparatorChar = "\"c, "C:\CALRODOR", Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/CALRODOR")
     Public gstrAppName As String = "" + gstrAppName + ""  ' #Replace ProductName
     Public gstrDistributorName As String = "Distributor Name"
     Public Const gintFormMarginX As Integer = 20
@@ -321,7 +325,7 @@ Module modDACglobals
         Return blnReturn
     End Function
 
-    Private Enum enumScanType
+    Public Enum enumScanType
         inteOpticon2001
         inteTextFile
         inteCSVFile

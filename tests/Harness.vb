@@ -1,0 +1,139 @@
+Imports Microsoft.Win32
+Imports System.Net.Sockets
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What the tests share: a fresh data folder and registry for each test (the test run has its own
+''' HOME), answers to the program's message boxes and dialogs, and the local FTP host.
+''' </summary>
+Public Module Harness
+
+    ''' <summary>The texts of the message boxes shown since the last Fresh.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    ''' <summary>The button pressed on the next message boxes.</summary>
+    Public Answer As DialogResult = DialogResult.OK
+    Private ReadOnly mcolDialogs As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private WithEvents mtmrDialogs As Timer
+
+    ''' <summary>
+    ''' Starts each test as on a new machine: no data folder, no stored settings, no open screens.
+    ''' </summary>
+    Public Sub Fresh()
+        For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            objForm.Dispose()
+        Next
+        Global.VelveRo.My.MyProject.Forms.frmDACmain = Nothing
+        If Directory.Exists(gstrCALRODORPath) Then Directory.Delete(gstrCALRODORPath, True)
+        Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\SELTAVO", False)
+        gobjSettings = Nothing
+        Messages.Clear()
+        mcolDialogs.Clear()
+        Answer = DialogResult.OK
+        If mtmrDialogs Is Nothing Then mtmrDialogs = New Timer With {.Interval = 50, .Enabled = True}
+    End Sub
+
+    ''' <summary>
+    ''' When a form of type T is next shown, runs pact on it (e.g. fills it in and closes it).
+    ''' </summary>
+    Public Sub WhenShown(Of T As Form)(ByVal pact As Action(Of T))
+        mcolDialogs.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) pact(CType(f, T))))
+    End Sub
+
+    Private Sub mtmrDialogs_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mtmrDialogs.Tick
+        For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not objForm.Visible Then Continue For
+            If objForm.GetType().FullName = "System.Windows.Forms.MessageBox+MessageBoxForm" Then
+                Messages.Add(CStr(objForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objForm)))
+                objForm.DialogResult = Answer
+                Continue For
+            End If
+            Dim intAt As Integer = mcolDialogs.FindIndex(Function(p) p.Key Is objForm.GetType())
+            If intAt >= 0 Then
+                Dim actDialog = mcolDialogs(intAt).Value
+                mcolDialogs.RemoveAt(intAt)
+                actDialog(objForm)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Lets the program handle its pending window messages and timers.</summary>
+    Public Sub Pump(Optional ByVal pintMilliseconds As Integer = 100)
+        Dim dteUntil As Date = Now.AddMilliseconds(pintMilliseconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < dteUntil
+    End Sub
+
+    ''' <summary>Pumps until pcond holds, for at most 20 seconds.</summary>
+    Public Function WaitFor(ByVal pcond As Func(Of Boolean)) As Boolean
+        Dim dteUntil As Date = Now.AddSeconds(20)
+        Do Until pcond()
+            If Now > dteUntil Then Return False
+            Pump(20)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>An open form of type T, or Nothing.</summary>
+    Public Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault()
+    End Function
+
+#Region "The local FTP host"
+    Private mobjFtpProcess As Process
+    Public ReadOnly Property FtpRoot As String = Path.Combine(Path.GetTempPath(), "velvero-host-" & Process.GetCurrentProcess().Id)
+    Public Property FtpPort As Integer
+    Public Const FtpUser As String = "DACEXP"
+    Public Const FtpPassword As String = "secret"
+    Public Const HostFolder As String = "/QDLS/CALRODORExp"
+
+    ''' <summary>The host's copy of a file, e.g. Host("OUT/ITEMS.DAT").</summary>
+    Public Function Host(ByVal pstrRelative As String) As String
+        Return FtpRoot & HostFolder & "/" & pstrRelative
+    End Function
+
+    ''' <summary>
+    ''' Starts the FTP host once (Debian's pyftpdlib on 127.0.0.1 and a free port), empties its
+    ''' folder and points the program's host settings at it with the FtpWebRequest methods.
+    ''' </summary>
+    Public Sub UseHost()
+        If mobjFtpProcess Is Nothing OrElse mobjFtpProcess.HasExited Then
+            Dim objListener As New TcpListener(Net.IPAddress.Loopback, 0)
+            objListener.Start()
+            FtpPort = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
+            objListener.Stop()
+            Directory.CreateDirectory(FtpRoot)
+            mobjFtpProcess = Process.Start(New ProcessStartInfo("python3", String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d {1} -u {2} -P {3}", FtpPort, FtpRoot, FtpUser, FtpPassword)) With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True})
+            mobjFtpProcess.BeginErrorReadLine()
+            mobjFtpProcess.BeginOutputReadLine()
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not mobjFtpProcess.HasExited Then mobjFtpProcess.Kill()
+            Dim dteUntil As Date = Now.AddSeconds(10)
+            Do
+                Try
+                    Using objClient As New TcpClient("127.0.0.1", FtpPort)
+                    End Using
+                    Exit Do
+                Catch ex As SocketException
+                    If Now > dteUntil Then Throw
+                    Threading.Thread.Sleep(100)
+                End Try
+            Loop
+        End If
+        If Directory.Exists(FtpRoot & "/QDLS") Then Directory.Delete(FtpRoot & "/QDLS", True)
+        For Each strFolder As String In {"IN", "OUT", "Devices", "DEVICES", "COPY"}
+            Directory.CreateDirectory(Host(strFolder))
+        Next
+        objSettings.strHostFTPSite = "127.0.0.1"
+        objSettings.strHostFTPPort = FtpPort.ToString
+        objSettings.strHostUsername = FtpUser
+        objSettings.strHostPassword = FtpPassword
+        objSettings.strHostCALRODORFolder = HostFolder
+        objSettings.blnHostUsePassive = True
+        objSettings.intUploadMethodIndex = 0
+        objSettings.intDownloadMethodIndex = 0
+    End Sub
+#End Region
+
+End Module
