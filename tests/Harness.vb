@@ -76,6 +76,16 @@ Public Module Harness
         Return True
     End Function
 
+    ''' <summary>
+    ''' Shows the main window (the default instance that Initial Settings opens) and lets it load.
+    ''' </summary>
+    Public Function OpenMain() As frmDACmain
+        Dim frmMain As frmDACmain = Global.VelveRo.My.MyProject.Forms.frmDACmain
+        frmMain.Show()
+        Pump()
+        Return frmMain
+    End Function
+
     ''' <summary>An open form of type T, or Nothing.</summary>
     Public Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().FirstOrDefault()

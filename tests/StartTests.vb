@@ -31,15 +31,22 @@ Public Class StartTests
         objSettings.blnNewVersion = False
         Assert.True(objSettings.SaveSettings(), objSettings.strError)
         gobjSettings = Nothing
+        Directory.CreateDirectory(objSettings.strLocalExportPath)
+        File.WriteAllText(objSettings.strLocalExportPath & "\H001234000007O00200012.ORD", "")
         Dim strShown As String = ""
+        Dim strOrders As String = ""
         RunProgram(Sub()
                        Dim frmMain = OpenForm(Of frmDACmain)()
                        If frmMain IsNot Nothing AndAlso frmMain.Visible Then
                            strShown = String.Join(",", frmMain.MdiChildren.Where(Function(f) f.Visible).Select(Function(f) f.GetType().Name))
+                           Dim dgOrders = OpenForm(Of frmCALRODORStart)().dgOrders
+                           strOrders = String.Join(",", dgOrders.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & "/" & r.Cells(2).Value))
                            frmMain.Close()
                        End If
                    End Sub)
         Assert.Equal("frmCALRODORStart", strShown)
-        Assert.True(Directory.Exists(gstrCALRODORPath & "\OrdersToExport"))
+        Assert.Equal("001234/000007", strOrders)
+        Assert.True(Directory.Exists(gstrCALRODORPath & "\FilesToImport"))
+        Assert.True(Directory.Exists(gstrCALRODORPath & "\SavedOrders"))
     End Sub
 End Class
