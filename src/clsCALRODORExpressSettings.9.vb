@@ -756,7 +756,7 @@ Partial Public Class clsCALRODORExpressSettings
 
             ' Process.Start opens the file with the program registered for .pdf. If that fails the
             ' function returns False, although the file was already saved.
-            System.Diagnostics.Process.Start(pstrPDFFilename)
+            OpenDocument(pstrPDFFilename)
 
             Return True
 

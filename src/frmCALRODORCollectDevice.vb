@@ -731,7 +731,7 @@ Public Class frmCALRODORCollectDevice
             Dim strHelpFile As String = objSettings.strInstallPath & "DEHelp\DEColDevice.pdf"
 
             If IO.File.Exists(strHelpFile) Then
-                Process.Start(strHelpFile)
+                OpenDocument(strHelpFile)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

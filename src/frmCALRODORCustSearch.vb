@@ -546,7 +546,7 @@ Public Class frmCALRODORCustSearch
             If System.IO.File.Exists(strFilePath) = True Then
 
                 ' Opens the PDF with whatever program the shell associates with that file type.
-                System.Diagnostics.Process.Start(strFilePath)
+                OpenDocument(strFilePath)
 
             Else
 

@@ -508,7 +508,7 @@ Public Class frmCALRODORHostConnect
             strPath = objSettings.strInstallPath & "DEHelp\DEHostConnect.pdf"
 
             If File.Exists(strPath) Then
-                System.Diagnostics.Process.Start(strPath)
+                OpenDocument(strPath)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

@@ -612,7 +612,7 @@ Public Class frmCALRODORItemSearch
             ' The install path is joined with no separator, so it must already end with one.
             strHelpFile = objSettings.strInstallPath & "DEHelp\DEItemSearch.pdf"
             If File.Exists(strHelpFile) Then
-                Process.Start(strHelpFile)
+                OpenDocument(strHelpFile)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

@@ -409,7 +409,7 @@ Public Class frmCALRODORLabels
             Dim str1 As String = objSettings.strInstallPath & "DEHelp\DELabelPrinting.pdf"
 
             If System.IO.File.Exists(str1) Then
-                Process.Start(str1)
+                OpenDocument(str1)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If
@@ -1122,7 +1122,7 @@ Public Class frmCALRODORLabels
             mobjPDF.objDoc.Save(mstrLocalFile)
 
             '-- now, open the file into the viewer...
-            Process.Start(mstrLocalFile)
+            OpenDocument(mstrLocalFile)
 
             Return True
         Catch ex As Exception
@@ -1451,7 +1451,7 @@ Public Class frmCALRODORLabels
             mobjPDF.objDoc.Save(mstrLocalFile)
 
             '-- now, open the file into the viewer...
-            Process.Start(mstrLocalFile)
+            OpenDocument(mstrLocalFile)
 
             Return True
         Catch ex As Exception

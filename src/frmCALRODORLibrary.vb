@@ -344,7 +344,7 @@ Public Class frmCALRODORLibrary
             Dim strFilename As String = objSettings.strLocalImportPath & "\" & txtFile1.Text.Trim
             ' The file opens in whatever program the shell associates with it. A missing file or
             ' missing viewer fails silently with no status message.
-            System.Diagnostics.Process.Start(strFilename)
+            OpenDocument(strFilename)
         Catch ex As Exception
         End Try
     End Sub
@@ -352,7 +352,7 @@ Public Class frmCALRODORLibrary
     Private Sub btnView2_Click(sender As System.Object, e As System.EventArgs) Handles btnView2.Click
         Try
             Dim strFilename As String = objSettings.strLocalImportPath & "\" & txtFile2.Text.Trim
-            System.Diagnostics.Process.Start(strFilename)
+            OpenDocument(strFilename)
         Catch ex As Exception
         End Try
     End Sub
@@ -360,7 +360,7 @@ Public Class frmCALRODORLibrary
     Private Sub btnView3_Click(sender As System.Object, e As System.EventArgs) Handles btnView3.Click
         Try
             Dim strFilename As String = objSettings.strLocalImportPath & "\" & txtFile3.Text.Trim
-            System.Diagnostics.Process.Start(strFilename)
+            OpenDocument(strFilename)
         Catch ex As Exception
         End Try
     End Sub

@@ -753,7 +753,7 @@ Public Class frmCALRODORModeSettings
             Dim strHelpFile As String = objSettings.strInstallPath & "DEHelp\DEModeSettings.pdf"
             If File.Exists(strHelpFile) Then
                 ' Opens the PDF with whatever program Windows associates with that file type.
-                Process.Start(strHelpFile)
+                OpenDocument(strHelpFile)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

@@ -62,7 +62,7 @@ Partial Public Class frmCALRODOROrderEdit
             ' Process.Start opens the PDF with whatever viewer the shell associates with the file.
             ' A missing file is reported through strMessage by the Catch below.
             If System.IO.File.Exists(strHelp) Then
-                Process.Start(strHelp)
+                OpenDocument(strHelp)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If
@@ -103,7 +103,7 @@ Partial Public Class frmCALRODOROrderEdit
             End If
 
             If File.Exists(objSettings.strPDFOrder) Then
-                Process.Start(objSettings.strPDFOrder)
+                OpenDocument(objSettings.strPDFOrder)
             Else
 
                 ' New report and data objects are assigned for every print, so each receipt starts

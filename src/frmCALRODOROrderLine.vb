@@ -458,7 +458,7 @@ Found:
             If System.IO.File.Exists(strFile) Then
                 ' Process.Start opens the PDF with whatever program is associated with the
                 ' extension.
-                System.Diagnostics.Process.Start(strFile)
+                OpenDocument(strFile)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

@@ -459,7 +459,7 @@ Public Class frmCALRODOROrderView
       strFilePath = objSettings.strInstallPath & "DEHelp\DEOrderView.pdf"
       If System.IO.File.Exists(strFilePath) Then
         ' The PDF opens in whatever program Windows associates with the file type.
-        System.Diagnostics.Process.Start(strFilePath)
+        OpenDocument(strFilePath)
       Else
         Throw New Exception("Help file has not been installed.")
       End If

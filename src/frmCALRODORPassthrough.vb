@@ -1003,7 +1003,7 @@ Public Class frmCALRODORPassthrough
             ' An existing PDF is opened as it is, so changing Prefix with "Q" has no effect until
             ' it is deleted.
             If System.IO.File.Exists(objSettings.strPDFFilename) Then
-                System.Diagnostics.Process.Start(objSettings.strPDFFilename)
+                OpenDocument(objSettings.strPDFFilename)
             Else
 
 
@@ -1264,7 +1264,7 @@ NextLine:
             ' No separator is added, so strInstallPath must end with a backslash.
             Dim strPathFile As String = objSettings.strInstallPath & "DEHelp\DEPassthrough.pdf"
             If System.IO.File.Exists(strPathFile) Then
-                System.Diagnostics.Process.Start(strPathFile)
+                OpenDocument(strPathFile)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

@@ -198,7 +198,7 @@ Public Class frmCALRODORPrintLabels
             mobjPDF.objDoc.Save(strPathFile)
 
             ' This opens the PDF in the application Windows associates with it.
-            Process.Start(strPathFile)
+            OpenDocument(strPathFile)
 
             mobjPDF.objSheet.blnPrintPageMargin = pblnPageOrder
             mobjPDF.objSheet.blnPrintLabelMargin = pblnMargin
@@ -277,7 +277,7 @@ Public Class frmCALRODORPrintLabels
 
             mobjPDF.objDoc.Save(strPathFile)
 
-            Process.Start(strPathFile)
+            OpenDocument(strPathFile)
 
             Return True
         Catch ex As Exception

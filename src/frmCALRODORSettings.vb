@@ -556,7 +556,7 @@ Public Class frmCALRODORSettings
             strFile = objSettings.strInstallPath & "DEHelp\DEActivate.pdf"
 
             If System.IO.File.Exists(strFile) Then
-                System.Diagnostics.Process.Start(strFile)
+                OpenDocument(strFile)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

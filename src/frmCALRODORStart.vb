@@ -1269,7 +1269,7 @@ Public Class frmCALRODORStart
 
             ' Open the help file with its default viewer.
             If File.Exists(strHelpFile) Then
-                System.Diagnostics.Process.Start(strHelpFile)
+                OpenDocument(strHelpFile)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

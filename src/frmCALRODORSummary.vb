@@ -348,7 +348,7 @@ Public Class frmCALRODORSummary
             strFile = objSettings.strInstallPath & "\DEHelp\DEStart.pdf"
             If System.IO.File.Exists(strFile) Then
                 ' The shell opens the PDF with whatever program is associated with .pdf files.
-                System.Diagnostics.Process.Start(strFile)
+                OpenDocument(strFile)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

@@ -691,7 +691,7 @@ Public Class frmCALRODORViewHistory
             pstrFilePath = objSettings.strInstallPath & "DEHelp\DEViewHistory.pdf"
             If File.Exists(pstrFilePath) Then
                 ' Opens the PDF with whatever program Windows associates with that file type.
-                Process.Start(pstrFilePath)
+                OpenDocument(pstrFilePath)
             Else
                 Throw New Exception("Help file has not been installed.")
             End If

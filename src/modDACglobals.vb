@@ -42,6 +42,18 @@ Module modDACglobals
     Public gobjSettings As clsCALRODORExpressSettings
 
 
+    ''' <summary>
+    ''' Opens a document with the program registered for its type. Mono's Process.Start does not hand
+    ''' a document on to xdg-open, so there xdg-open is started directly.
+    ''' </summary>
+    Public Sub OpenDocument(ByVal pstrFile As String)
+        If Path.DirectorySeparatorChar = "\"c Then
+            Process.Start(pstrFile)
+        Else
+            Process.Start(New ProcessStartInfo("xdg-open", """" & pstrFile.Replace("\", "/") & """") With {.UseShellExecute = False})
+        End If
+    End Sub
+
     Public Property dateToExpire() As Date
         Get
             Return gdateToExpire

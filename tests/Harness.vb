@@ -26,8 +26,11 @@ Public Module Harness
         Global.VelveRo.My.MyProject.Forms.frmDACmain = Nothing
         If Directory.Exists(gstrCALRODORPath) Then Directory.Delete(gstrCALRODORPath, True)
         Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\SELTAVO", False)
+        ' The runner's application base has no closing separator, the program's own start has one.
+        If Not gstrInstallPath.EndsWith("/") Then gstrInstallPath &= "/"
         gobjSettings = Nothing
         Messages.Clear()
+        File.Delete(Environment.GetEnvironmentVariable("XDG_OPEN_LOG"))
         mcolDialogs.Clear()
         Answer = DialogResult.OK
         If mtmrDialogs Is Nothing Then mtmrDialogs = New Timer With {.Interval = 50, .Enabled = True}
@@ -84,6 +87,12 @@ Public Module Harness
         frmMain.Show()
         Pump()
         Return frmMain
+    End Function
+
+    ''' <summary>The documents the program asked the desktop to open since the last Fresh.</summary>
+    Public Function Opened() As String()
+        Dim strLog As String = Environment.GetEnvironmentVariable("XDG_OPEN_LOG")
+        Return If(File.Exists(strLog), File.ReadAllLines(strLog), New String() {})
     End Function
 
     ''' <summary>An open form of type T, or Nothing.</summary>
