@@ -403,7 +403,7 @@ Partial Public Class frmCALRODOROrderEdit
             strSymbology = mclsBarCodes.barCodes.Item(pintIndex).readableSymbology
 
             Select Case strSymbology.ToUpper
-                Case "CODE 39"  'should start with a Q,U  or * or end with *
+                Case "CODE 39", "3OF9"  'should start with a Q,U  or * or end with *
 
                     strPrefix = strBarcode.Substring(0, 1)
 
@@ -471,7 +471,7 @@ Partial Public Class frmCALRODOROrderEdit
 
             Select Case strSymbology.ToUpper
 
-                Case "CODE 39"
+                Case "CODE 39", "3OF9"
 
                     strPrefix = strBarcode.Substring(0, 1)
 
@@ -544,8 +544,7 @@ Partial Public Class frmCALRODOROrderEdit
 
                 Select Case strSymbology.ToUpper
 
-                    ' Both symbology names are accepted for quantity codes, while the item and
-                    ' unit checks look only for CODE 39.
+                    ' Both symbology names are accepted, as in the item and unit checks.
                     Case "CODE 39", "3OF9"
 
                         strPrefix = strBarcode.Substring(0, 1)
@@ -681,7 +680,7 @@ Partial Public Class frmCALRODOROrderEdit
             btnSave.Cursor = Cursors.WaitCursor
             mobjOrder.mstrCustNumber = txtCustNo.Text
             mobjOrder.mstrOrderNumber = txtRemoteOrderNo.Text
-            mobjOrder.mstrOrderType = cboOrderType.Text
+            mobjOrder.mstrOrderType = cboOrderType.Text.Substring(0, 1)
             mobjOrder.mstrRoute = txtRoute.Text
             mobjOrder.mstrPONumber = txtPO.Text
             mobjOrder.mstrMessage = txtMessage.Text
@@ -696,10 +695,10 @@ Partial Public Class frmCALRODOROrderEdit
             mobjOrder.mstrOrderItemCnt = lblItemCnt.Text
             mobjOrder.mstrOrderPieceCnt = lblPieceCnt.Text
 
-            ' SaveOrder reports failure by returning False, with the text in objSettings.strError;
+            ' SaveOrder reports failure by returning False, with the text in the order's mstrError;
             ' this turns it into an exception for the catch.
             If mobjOrder.SaveOrder(mobjSelItems) = False Then
-                Throw New Exception(objSettings.strError)
+                Throw New Exception(mobjOrder.mstrError)
             End If
 
             'save message goes on screen
@@ -709,7 +708,7 @@ Partial Public Class frmCALRODOROrderEdit
             mstrFilename = mobjOrder.mstrNewFileName
 
             'save the last order number
-            objSettings.intLastOrderNumber = txtRemoteOrderNo.Text
+            objSettings.intLastOrderNumber = Math.Max(objSettings.intLastOrderNumber, CInt(txtRemoteOrderNo.Text))
 
             objSettings.SaveSettings()
 
@@ -754,7 +753,7 @@ Partial Public Class frmCALRODOROrderEdit
             btnSave.Cursor = Cursors.WaitCursor
             mobjOrder.mstrCustNumber = txtCustNo.Text
             mobjOrder.mstrOrderNumber = txtRemoteOrderNo.Text
-            mobjOrder.mstrOrderType = cboOrderType.Text
+            mobjOrder.mstrOrderType = cboOrderType.Text.Substring(0, 1)
             mobjOrder.mstrRoute = txtRoute.Text
             mobjOrder.mstrPONumber = txtPO.Text
             mobjOrder.mstrMessage = txtMessage.Text
@@ -763,7 +762,7 @@ Partial Public Class frmCALRODOROrderEdit
             mobjOrder.mstrOrderPieceCnt = "99"
 
             If mobjOrder.SaveOrder(mobjSelItems) = False Then
-                Throw New Exception(objSettings.strError)
+                Throw New Exception(mobjOrder.mstrError)
             End If
 
             'save message goes on screen
@@ -774,7 +773,7 @@ Partial Public Class frmCALRODOROrderEdit
             mstrFilename = mobjOrder.mstrNewFileName
 
             'save the last order number
-            objSettings.intLastOrderNumber = txtRemoteOrderNo.Text
+            objSettings.intLastOrderNumber = Math.Max(objSettings.intLastOrderNumber, CInt(txtRemoteOrderNo.Text))
             objSettings.SaveSettings()
 
             'reset wait indicator

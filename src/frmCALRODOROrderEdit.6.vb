@@ -530,7 +530,7 @@ Partial Public Class frmCALRODOROrderEdit
     End Sub
 
     ''' <summary>
-    ''' A False result from SaveOrderAsOS is turned into an exception carrying objSettings.strError.
+    ''' A False result from SaveOrderAsOS is turned into an exception carrying the order's mstrError.
     ''' The cursor is restored on both the success and failure paths.
     ''' </summary>
     Private Function PerformSaveAsOrderSheet() As Boolean
@@ -541,7 +541,7 @@ Partial Public Class frmCALRODOROrderEdit
             btnSave.Cursor = Cursors.WaitCursor
 
             If Not (mobjOrder.SaveOrderAsOS(dgLines)) Then
-                Throw New Exception(objSettings.strError)
+                Throw New Exception(mobjOrder.mstrError)
             End If
 
             strMessage("Saved order sheet. ", 0)
