@@ -203,6 +203,7 @@ Public Class clsDESelItems
                 'record wasn't found over in Item.DAT
             End Try
             Try
+                mdtItems.AcceptChanges()
             Catch ex As Exception
                 'record wasn't found over in write out file
             End Try
@@ -562,7 +563,7 @@ Public Class clsDESelItems
                 dr(enumDTColumns.inteColLine) = mdtItems.Rows.Count + 1
                 dr(enumDTColumns.inteColWhseCd) = objSettings.strDefaultWarehouse
                 ' The stored item number is the item number followed by the filler text.
-                strItem = pobj.Item(iLoop1).mstrItemNo & pobj.Item(iLoop1).mstrFiller
+                strItem = (pobj.Item(iLoop1).mstrItemNo & pobj.Item(iLoop1).mstrFiller).Trim
                 dr(enumDTColumns.inteColItem) = strItem
                 ' Val turns the unit into a number stored as text, so "01" is stored as "1".
                 ' Lookups must use that form.
