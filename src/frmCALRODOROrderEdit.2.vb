@@ -903,7 +903,7 @@ Partial Public Class frmCALRODOROrderEdit
 
             intItem = -1
             If (mobjCustomer.mstrCustNumber <> strNull) Then
-                intItem = cboCustomer.FindString(mobjCustomer.mstrCustNumber)
+                intItem = cboCustomer.FindString(mobjCustomer.mstrCustomer.PadRight(35, " ") & ":" & mobjCustomer.mstrCustNumber)
                 If (intItem >= 0) Then
                     cboCustomer.SelectedIndex = intItem
                 Else
