@@ -158,6 +158,9 @@ Public Class frmCALRODORPrintLabels
                 mstrError = ex.Message
             End Try
 
+            ' The PDF takes the sheet currently selected in the sheet combo.
+            mobjPDF.objSheet = mclsLabels.objSelectedLabel
+
             ' The two margin flags are saved and forced on so the template shows page and label
             ' outlines. They are put back only after the save and open succeed.
             Dim pblnPageOrder As Boolean
@@ -168,8 +171,6 @@ Public Class frmCALRODORPrintLabels
             mobjPDF.objSheet.blnPrintLabelMargin = True
 
             mobjPDF.PrintDocmentInfo()
-            ' The PDF takes the sheet currently selected in the sheet combo.
-            mobjPDF.objSheet = mclsLabels.objSelectedLabel
             mobjPDF.SetPageSize(objLabels.objSelectedLabel.sngPgWidth, objLabels.objSelectedLabel.sngPgHeight)
             ' The template turns landscape when the page is wider than tall, or failing that when
             ' a label is wider than tall.
