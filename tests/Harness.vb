@@ -15,14 +15,17 @@ Public Module Harness
     Public Answer As DialogResult = DialogResult.OK
     Private ReadOnly mcolDialogs As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private WithEvents mtmrDialogs As Timer
+    Private ReadOnly mcolSeen As New HashSet(Of Form)
 
     ''' <summary>
     ''' Starts each test as on a new machine: no data folder, no stored settings, no open screens.
     ''' </summary>
     Public Sub Fresh()
-        For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+        ' Dialogs the program closes but never disposes would be finalized later, which fails under Mono.
+        For Each objForm As Form In Application.OpenForms.Cast(Of Form).Concat(mcolSeen).ToList()
             objForm.Dispose()
         Next
+        mcolSeen.Clear()
         Global.VelveRo.My.MyProject.Forms.frmDACmain = Nothing
         If Directory.Exists(gstrCALRODORPath) Then Directory.Delete(gstrCALRODORPath, True)
         Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\SELTAVO", False)
@@ -45,6 +48,7 @@ Public Module Harness
 
     Private Sub mtmrDialogs_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mtmrDialogs.Tick
         For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            mcolSeen.Add(objForm)
             If Not objForm.Visible Then Continue For
             If objForm.GetType().FullName = "System.Windows.Forms.MessageBox+MessageBoxForm" Then
                 Messages.Add(CStr(objForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objForm)))

@@ -8,7 +8,6 @@ Imports System.Runtime.ExceptionServices
 ''' saved folders.
 ''' </summary>
 Public Class OrderTests
-    Private Const NotInstalled As String = "Help file has not been installed."
     Private mex As Exception
 
     Public Sub New()
@@ -386,42 +385,32 @@ Public Class OrderTests
     End Sub
 
     <Fact>
-    Public Sub HelpButtonsFindTheirPdf()
-        Dim strHelp = gstrCALRODORPath & "/help/"
-        Directory.CreateDirectory(strHelp & "DEHelp")
-        For Each strPdf In {"DENewCredit", "DEItemSearch", "DECustSearch", "DELineEdit", "DEViewHistory", "DEOrderView"}
-            File.WriteAllText(strHelp & "DEHelp/" & strPdf & ".pdf", "%PDF")
-        Next
+    Public Sub HelpButtonsOpenTheirPdf()
         Directory.CreateDirectory(objSettings.strLocalSavePath)
         File.WriteAllText(objSettings.strLocalSavePath & "\X000100000030O00100005.ORD", Ord("000100", "I001234       005+ 0000000  "))
         Dim st = Start()
-        objSettings.strInstallPath = strHelp
         objSettings.blnAllowCR = True
-        Dim help = Sub(b As Button, msg As Func(Of String))
+        Dim help = Sub(b As Button, strPdf As String)
                        b.PerformClick()
-                       Assert.NotEqual(NotInstalled, msg())
-                       Assert.NotEqual("", msg())
+                       Assert.True(WaitFor(Function() Opened().Length > 0 AndAlso Opened().Last().EndsWith("/DEHelp/" & strPdf & ".pdf")), strPdf)
                    End Sub
         Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
             Sub(f)
                 f.cboCustomer.SelectedIndex = 0
                 f.cboOrderType.SelectedItem = "Credit"
                 Line(f, "1234")
-                help(f.btnHelp, Function() f.lblMessage.Text)
-                f.cboOrderType.SelectedItem = "Order"
-                f.btnHelp.PerformClick()
-                Assert.Equal(NotInstalled, f.lblMessage.Text)
-                Run(Of frmCALRODORItemSearch)(Sub() f.btnItemSearch.PerformClick(), Sub(s) help(s.btnHelp, Function() s.lblMessage.Text))
+                help(f.btnHelp, "DENewCredit")
+                Run(Of frmCALRODORItemSearch)(Sub() f.btnItemSearch.PerformClick(), Sub(s) help(s.btnHelp, "DEItemSearch"))
                 f.ssTabs.SelectedIndex = 0
-                Run(Of frmCALRODORCustSearch)(Sub() f.btnCustSearch.PerformClick(), Sub(s) help(s.btnHelp, Function() s.lblMessage.Text))
+                Run(Of frmCALRODORCustSearch)(Sub() f.btnCustSearch.PerformClick(), Sub(s) help(s.btnHelp, "DECustSearch"))
                 f.ssTabs.SelectedIndex = 1
-                Run(Of frmCALRODOROrderLine)(Sub() LineMenu(f, f.EditToolStripMenuItem), Sub(d) help(d.btnHelp, Function() d.lblMessage.Text))
+                Run(Of frmCALRODOROrderLine)(Sub() LineMenu(f, f.EditToolStripMenuItem), Sub(d) help(d.btnHelp, "DELineEdit"))
             End Sub)
         Dim fm = Global.VelveRo.My.MyProject.Forms.frmDACmain
         fm.ViewHistoryToolStripMenuItem.PerformClick()
         Dim h = OpenForm(Of frmCALRODORViewHistory)()
-        help(h.btnHelp, Function() fm.StatusStrip1.Items(2).Text)
-        Run(Of frmCALRODOROrderView)(Sub() h.btnView.PerformClick(), Sub(v) help(v.btnHelp, Function() v.lblMessage.Text))
+        help(h.btnHelp, "DEViewHistory")
+        Run(Of frmCALRODOROrderView)(Sub() h.btnView.PerformClick(), Sub(v) help(v.btnHelp, "DEOrderView"))
     End Sub
 
     <Fact>
