@@ -768,7 +768,7 @@ Partial Public Class clsCALRODORExpressSettings
       If Not LoadRegistryValue("LastOrderNumber", strApplicationSetting, mintLastOrderNumber, mstrError) Then
         Throw New Exception(mstrError)
       End If
-      If strApplicationSetting <> "" Then mintLastOrderNumber = CInt(strApplicationSetting)
+      mintLastOrderNumber = CInt(strApplicationSetting)
       mstrMessage = "Settings loaded."
       Return True
     Catch ex As System.Exception
