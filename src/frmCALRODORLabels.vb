@@ -171,9 +171,7 @@ Public Class frmCALRODORLabels
                 If mstrLicenseKey = "" Then
                     MsgBox("Please click the Authorize button to get the latest license key.", MsgBoxStyle.OkCancel, "Invalid License Key")
                     DisableUI()
-                    ' Exit Try leaves only the inner Try. The fields below are still filled and
-                    ' EnableUI still runs, re-enabling the groups DisableUI has just turned off.
-                    Exit Try
+                    Exit Sub
                 End If
 
                 If mintDaysExpired < 15 Then
@@ -252,7 +250,7 @@ Public Class frmCALRODORLabels
 
             '-- check whether the host authorizes the user...
             If Not mobjFTP.IsAuthHost(txtAuthUser.Text, txtAuthPass.Text) AndAlso Not mobjFTP.IsAuthHostNoFTP(txtAuthUser.Text, txtAuthPass.Text) Then
-                Throw New Exception(mobjFTP.strMessage)
+                Throw New Exception(mobjFTP.strError)
             End If
 
             txtCALRODORServer.Text = mobjFTP.strCompany
