@@ -1073,11 +1073,6 @@ Public Class clsDOPDFReport
             For iR As Integer = 1 To objSheet.intRows
                 For iC = 1 To objSheet.intCols
                     Dim rc As RectangleF = New RectangleF(sngX, sngY, msngLW, msngLH)
-                    If Not mobjDoc Is Nothing Then
-                        mobjDoc = Nothing
-                    End If
-                    mobjDoc = New C1.C1Pdf.C1PdfDocument
-
                     objBarcode.PrintRetailLabel(mobjDoc, rc, mobjSheet, mobjLabelData, True)
                     sngX = sngX + msngLW + msngCS
                     mintItems = mintItems + 1

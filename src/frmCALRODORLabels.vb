@@ -1052,6 +1052,8 @@ Public Class frmCALRODORLabels
             Catch ex As Exception
             End Try
 
+            ' Setting intItems starts a new document, so it comes before the document settings.
+            mobjPDF.intItems = 1
             mobjPDF.PrintDocmentInfo()
             '-- set the report properties...
 
@@ -1070,8 +1072,6 @@ Public Class frmCALRODORLabels
             ElseIf objLabels.objSelectedLabel.sngLabHeight < objLabels.objSelectedLabel.sngLabWidth Then
                 mobjPDF.objDoc.Landscape = True
             End If
-
-            mobjPDF.intItems = 1
 
             Dim x As Integer
             ' The loop runs once, and x = 1 is the page and label position passed to the print
@@ -1375,6 +1375,9 @@ Public Class frmCALRODORLabels
                 intPages = 1
             End If
 
+            ' i1 is reused as the page counter below, so the row count is saved here first.
+            ' Setting intItems starts a new document, so it comes before the document settings.
+            mobjPDF.intItems = i1
             mobjPDF.PrintDocmentInfo()
             '-- set the report properties...
 
@@ -1394,9 +1397,6 @@ Public Class frmCALRODORLabels
             If objLabels.objSelectedLabel.sngLabHeight < objLabels.objSelectedLabel.sngLabWidth Then
                 mobjPDF.objDoc.Landscape = True
             End If
-
-            ' i1 is reused as the page counter below, so the row count is saved here first.
-            mobjPDF.intItems = i1
 
             For i1 = 1 To intPages
 
