@@ -683,7 +683,7 @@ Public Class frmCALRODORLabels
     Private Function LoadLabelDataGrid() As Boolean
         Try
             Try
-                LoadLabelData(mobjSLItem, mobjLabelData, "0", txtPrice.Text)
+                LoadLabelData(mobjSLItem, mobjLabelData, mintUnitToPrint, txtPrice.Text)
             Catch ex As Exception
                 mstrError = ex.Message
             End Try
@@ -710,6 +710,8 @@ Public Class frmCALRODORLabels
                 End If
 
                 If cboUnit.Visible Then
+                    Dim intUnitIndex As Integer = Math.Max(cboUnit.SelectedIndex, 0)
+                    mblnLoading = True
                     cboUnit.Items.Clear()
                     cboUnit.Items.Add("0-Standard Selling Unit")
                     ' A unit is offered only when flagged "Y" and it is not the standard selling
@@ -731,9 +733,10 @@ Public Class frmCALRODORLabels
                         cboUnit.Items.Add("4-" & mobjSLItem.strUM4 & "-" & mobjSLItem.strUPC4)
                     End If
 
-                    ' Setting SelectedIndex after Items.Clear raises cboUnit_SelectedIndexChanged,
-                    ' which calls LoadLabelDataGrid again.
-                    cboUnit.SelectedIndex = 0
+                    ' The choice is kept; while mblnLoading is set, cboUnit_SelectedIndexChanged
+                    ' does not call LoadLabelDataGrid again.
+                    cboUnit.SelectedIndex = Math.Min(intUnitIndex, cboUnit.Items.Count - 1)
+                    mblnLoading = False
                 End If
 
                 Try
@@ -899,8 +902,6 @@ Public Class frmCALRODORLabels
                     dl.dtData.Rows(6)("colExample") = Mid(pobjItem.strUPC4, 6, 5)
                     dl.dtData.Rows(7)("colExample") = pobjItem.strUPC4
 
-                ' Callers in this file pass "0", so this branch, which uses the unit-2 UPC, is the
-                ' one taken.
                 Case Else
 
                     '-- upc's and scancodes...
@@ -933,6 +934,7 @@ Public Class frmCALRODORLabels
                 End If
             End If
 
+            If mblnLoading Then Exit Sub
             LoadLabelDataGrid()
 
         Catch ex As Exception
