@@ -144,7 +144,7 @@ Public Class clsDOBarcodeRetail
 
                         ' An image that cannot be opened or drawn skips only this row.
                         Try
-                            Dim newbmp As New Bitmap(strBarCodeFilename)
+                            Dim newbmp As New Bitmap(strBarCodeFilename.Replace("\"c, IO.Path.DirectorySeparatorChar))
                             ppdf.DrawImage(newbmp, rect)
                         Catch ex As Exception
 
@@ -305,7 +305,7 @@ Public Class clsDOBarcodeRetail
 
                         Dim rect As New RectangleF(intRelx, intRelY, intFontSize, intBCHeight)
 
-                        Dim newbmp As New Bitmap(strBarCodeFilename)
+                        Dim newbmp As New Bitmap(strBarCodeFilename.Replace("\"c, IO.Path.DirectorySeparatorChar))
                         ppdf.DrawImage(newbmp, rect)
 
                         Continue For
@@ -470,7 +470,7 @@ Public Class clsDOBarcodeRetail
                         intRelX = CInt(Val(row.Item("colPosX")))
                         intRelY = CInt(Val(row.Item("colPosY")))
 
-                        oGraphic.DrawImage(New Drawing.Bitmap(strBarCodeFilename), intRelX, intRelY, intFontSize, intBCHeight)
+                        oGraphic.DrawImage(New Drawing.Bitmap(strBarCodeFilename.Replace("\"c, IO.Path.DirectorySeparatorChar)), intRelX, intRelY, intFontSize, intBCHeight)
 
                     Else
 
@@ -520,10 +520,10 @@ Public Class clsDOBarcodeRetail
             strTemp = strTemp.Replace(".", "")
             strTemp = strTemp.Replace(":", "")
             Try
-                bmp.Save(strImageFilename, ImageFormat.Gif)
+                bmp.Save(strImageFilename.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
             Catch ex As Exception
                 strImageFilename = strImageFilename.Replace(".gif", strTemp & ".gif")
-                bmp.Save(strImageFilename, ImageFormat.Gif)
+                bmp.Save(strImageFilename.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
             End Try
 
             oGraphic.Dispose()
@@ -586,10 +586,10 @@ Public Class clsDOBarcodeRetail
             ' over an image still in use can fail. The retry appends the time of day without
             ' separators, so 13:45:07.1234567 gives "1345071234567".
             Try
-                bmp.Save(pstrFilename, ImageFormat.Gif)
+                bmp.Save(pstrFilename.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
             Catch ex As Exception
                 pstrFilename = pstrFilename.Replace(".gif", strTemp & ".gif")
-                bmp.Save(pstrFilename, ImageFormat.Gif)
+                bmp.Save(pstrFilename.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
             End Try
 
             oGraphic.Dispose()

@@ -1009,7 +1009,7 @@ Public Class frmCALRODORLabels
                 strFile = cBC.PrintRetailLabelExample(clsSL, dl, True)
 
                 Dim img As Image
-                Dim str1 As String = strFile
+                Dim str1 As String = strFile.Replace("\"c, IO.Path.DirectorySeparatorChar)
 
                 ' Image.FromFile keeps the file open for as long as the Image is alive. The
                 ' picture box is resized to the image.
