@@ -1261,6 +1261,8 @@ Public Class frmCALRODORLabels
                         MsgBox("No label batches found for that customer")
 
                     End If
+                Else
+                    Throw New Exception(objSettings.strError)
                 End If
                 loadBatches()
                 strMessage("Batches updated.")
