@@ -171,9 +171,7 @@ Public Class frmCALRODORLabels
                 If mstrLicenseKey = "" Then
                     MsgBox("Please click the Authorize button to get the latest license key.", MsgBoxStyle.OkCancel, "Invalid License Key")
                     DisableUI()
-                    ' Exit Try leaves only the inner Try. The fields below are still filled and
-                    ' EnableUI still runs, re-enabling the groups DisableUI has just turned off.
-                    Exit Try
+                    Exit Sub
                 End If
 
                 If mintDaysExpired < 15 Then
@@ -252,7 +250,7 @@ Public Class frmCALRODORLabels
 
             '-- check whether the host authorizes the user...
             If Not mobjFTP.IsAuthHost(txtAuthUser.Text, txtAuthPass.Text) AndAlso Not mobjFTP.IsAuthHostNoFTP(txtAuthUser.Text, txtAuthPass.Text) Then
-                Throw New Exception(mobjFTP.strMessage)
+                Throw New Exception(mobjFTP.strError)
             End If
 
             txtCALRODORServer.Text = mobjFTP.strCompany
@@ -685,7 +683,7 @@ Public Class frmCALRODORLabels
     Private Function LoadLabelDataGrid() As Boolean
         Try
             Try
-                LoadLabelData(mobjSLItem, mobjLabelData, "0", txtPrice.Text)
+                LoadLabelData(mobjSLItem, mobjLabelData, mintUnitToPrint, txtPrice.Text)
             Catch ex As Exception
                 mstrError = ex.Message
             End Try
@@ -712,6 +710,8 @@ Public Class frmCALRODORLabels
                 End If
 
                 If cboUnit.Visible Then
+                    Dim intUnitIndex As Integer = Math.Max(cboUnit.SelectedIndex, 0)
+                    mblnLoading = True
                     cboUnit.Items.Clear()
                     cboUnit.Items.Add("0-Standard Selling Unit")
                     ' A unit is offered only when flagged "Y" and it is not the standard selling
@@ -733,9 +733,10 @@ Public Class frmCALRODORLabels
                         cboUnit.Items.Add("4-" & mobjSLItem.strUM4 & "-" & mobjSLItem.strUPC4)
                     End If
 
-                    ' Setting SelectedIndex after Items.Clear raises cboUnit_SelectedIndexChanged,
-                    ' which calls LoadLabelDataGrid again.
-                    cboUnit.SelectedIndex = 0
+                    ' The choice is kept; while mblnLoading is set, cboUnit_SelectedIndexChanged
+                    ' does not call LoadLabelDataGrid again.
+                    cboUnit.SelectedIndex = Math.Min(intUnitIndex, cboUnit.Items.Count - 1)
+                    mblnLoading = False
                 End If
 
                 Try
@@ -901,8 +902,6 @@ Public Class frmCALRODORLabels
                     dl.dtData.Rows(6)("colExample") = Mid(pobjItem.strUPC4, 6, 5)
                     dl.dtData.Rows(7)("colExample") = pobjItem.strUPC4
 
-                ' Callers in this file pass "0", so this branch, which uses the unit-2 UPC, is the
-                ' one taken.
                 Case Else
 
                     '-- upc's and scancodes...
@@ -935,6 +934,7 @@ Public Class frmCALRODORLabels
                 End If
             End If
 
+            If mblnLoading Then Exit Sub
             LoadLabelDataGrid()
 
         Catch ex As Exception
@@ -1009,7 +1009,7 @@ Public Class frmCALRODORLabels
                 strFile = cBC.PrintRetailLabelExample(clsSL, dl, True)
 
                 Dim img As Image
-                Dim str1 As String = strFile
+                Dim str1 As String = strFile.Replace("\"c, IO.Path.DirectorySeparatorChar)
 
                 ' Image.FromFile keeps the file open for as long as the Image is alive. The
                 ' picture box is resized to the image.
@@ -1054,6 +1054,8 @@ Public Class frmCALRODORLabels
             Catch ex As Exception
             End Try
 
+            ' Setting intItems starts a new document, so it comes before the document settings.
+            mobjPDF.intItems = 1
             mobjPDF.PrintDocmentInfo()
             '-- set the report properties...
 
@@ -1072,8 +1074,6 @@ Public Class frmCALRODORLabels
             ElseIf objLabels.objSelectedLabel.sngLabHeight < objLabels.objSelectedLabel.sngLabWidth Then
                 mobjPDF.objDoc.Landscape = True
             End If
-
-            mobjPDF.intItems = 1
 
             Dim x As Integer
             ' The loop runs once, and x = 1 is the page and label position passed to the print
@@ -1261,6 +1261,8 @@ Public Class frmCALRODORLabels
                         MsgBox("No label batches found for that customer")
 
                     End If
+                Else
+                    Throw New Exception(objSettings.strError)
                 End If
                 loadBatches()
                 strMessage("Batches updated.")
@@ -1377,6 +1379,9 @@ Public Class frmCALRODORLabels
                 intPages = 1
             End If
 
+            ' i1 is reused as the page counter below, so the row count is saved here first.
+            ' Setting intItems starts a new document, so it comes before the document settings.
+            mobjPDF.intItems = i1
             mobjPDF.PrintDocmentInfo()
             '-- set the report properties...
 
@@ -1396,9 +1401,6 @@ Public Class frmCALRODORLabels
             If objLabels.objSelectedLabel.sngLabHeight < objLabels.objSelectedLabel.sngLabWidth Then
                 mobjPDF.objDoc.Landscape = True
             End If
-
-            ' i1 is reused as the page counter below, so the row count is saved here first.
-            mobjPDF.intItems = i1
 
             For i1 = 1 To intPages
 
