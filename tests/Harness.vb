@@ -128,10 +128,8 @@ Public Module Harness
             FtpPort = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
             objListener.Stop()
             Directory.CreateDirectory(FtpRoot)
-            mobjFtpProcess = Process.Start(New ProcessStartInfo("python3", String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d {1} -u {2} -P {3}", FtpPort, FtpRoot, FtpUser, FtpPassword)) With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True})
-            mobjFtpProcess.BeginErrorReadLine()
-            mobjFtpProcess.BeginOutputReadLine()
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not mobjFtpProcess.HasExited Then mobjFtpProcess.Kill()
+            ' The host ends when this process does and its end of the host's input closes.
+            mobjFtpProcess = Process.Start(New ProcessStartInfo("/bin/sh", String.Format("-c ""/usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p {0} -w -d {1} -u {2} -P {3} >/dev/null 2>&1 & read x; kill $!""", FtpPort, FtpRoot, FtpUser, FtpPassword)) With {.UseShellExecute = False, .RedirectStandardInput = True})
             Dim dteUntil As Date = Now.AddSeconds(10)
             Do
                 Try

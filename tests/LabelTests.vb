@@ -418,14 +418,11 @@ Public Class LabelTests
 
     <Fact>
     Public Sub HelpOpensTheLabelPrintingGuide()
-        ' the program's folder, as a program run has it (xunit's domain gives it without the closing separator)
-        gstrInstallPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "/"
         Dim frm = OpenLabels()
 
         frm.btnHelp.PerformClick()
 
-        Assert.True(File.Exists(objSettings.strInstallPath & "DEHelp\DELabelPrinting.pdf"))
-        Assert.NotEqual("Help file has not been installed.", Status())
+        Assert.True(WaitFor(Function() Opened().Any(Function(f) f.EndsWith("/DEHelp/DELabelPrinting.pdf"))), Status())
     End Sub
 
     <Fact>
