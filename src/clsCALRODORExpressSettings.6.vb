@@ -703,7 +703,7 @@ Partial Public Class clsCALRODORExpressSettings
                     If Not Me.SetRegistryValueWithEncryption("ScanType", strValue, mstrError) Then
                         Throw New Exception(mstrError)
                     End If
-                    mstrColDevPort = strValue
+                    mintScanType = CInt(strValue)
 
                 Case Else
                     'ignore all other commands for now.
