@@ -59,7 +59,8 @@ Public Module Harness
             If intAt >= 0 Then
                 Dim actDialog = mcolDialogs(intAt).Value
                 mcolDialogs.RemoveAt(intAt)
-                actDialog(objForm)
+                ' Run after this tick, so that a message box the action raises is answered too.
+                objForm.BeginInvoke(Sub() actDialog(objForm))
             End If
         Next
     End Sub
@@ -154,6 +155,7 @@ Public Module Harness
         objSettings.blnHostUsePassive = True
         objSettings.intUploadMethodIndex = 0
         objSettings.intDownloadMethodIndex = 0
+        objSettings.SaveHostConnectSettings()
     End Sub
 #End Region
 
