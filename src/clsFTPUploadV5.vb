@@ -797,6 +797,8 @@ Public Class clsFTPUploadV5
 
             Dim blnReturn As Boolean = True
 
+            ' OUT is under the CALRODOR folder, as in DeleteFile, which removes the batches listed here.
+            If mftp.GetCurrentRemoteDir.ToUpper <> objSettings.strHostCALRODORFolder.ToUpper Then mftp.ChangeRemoteDir(objSettings.strHostCALRODORFolder.ToUpper)
             'This was going into the IN/ directory- customers should not access the IN (We are!)
             blnReturn = mftp.ChangeRemoteDir("OUT")
             If Not blnReturn Then
