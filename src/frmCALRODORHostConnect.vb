@@ -552,7 +552,8 @@ Public Class frmCALRODORHostConnect
             End If
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessageBox(mstrError, 1)
         End Try
     End Sub
 
@@ -569,7 +570,8 @@ Public Class frmCALRODORHostConnect
             End If
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessageBox(mstrError, 1)
         End Try
     End Sub
 
