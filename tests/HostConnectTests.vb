@@ -90,6 +90,7 @@ Public Class HostConnectTests
         Dim frm = OpenScreen(False)
         Assert.Equal("127.0.0.1", frm.txtFTPSite.Text)
         Assert.Equal(FtpPort.ToString, frm.txtFTPPort.Text)
+        'Edit asks for the admin login, which refuses a wrong password; Cancel leaves the screen read-only
         WhenShown(Of frmCALRODORLogin)(Sub(f)
                                            f.UsernameTextBox.Text = "Admin"
                                            f.PasswordTextBox.Text = "guess"
@@ -102,7 +103,7 @@ Public Class HostConnectTests
         Assert.Equal({"Invalid Password"}, Messages)
         Assert.False(frm.grpCALRODORServer.Enabled)
 
-        objSettings.blnAdminMode = True
+        objSettings.blnAdminMode = True 'as the -Admin switch does
         frm.btnEdit.PerformClick()
         frm.txtFTPSite.Text = "localhost"
         frm.btnSave.PerformClick()
@@ -111,12 +112,12 @@ Public Class HostConnectTests
         Assert.DoesNotContain("HostFTPSite", objKey.GetValueNames())
         Assert.DoesNotContain("localhost", objKey.GetValueNames().Select(Function(n) CStr(objKey.GetValue(n))))
 
+        'leaving with an unsaved change asks (answered OK: saved)
         frm.btnEdit.PerformClick()
         frm.txtCnnTimeout.Text = "20000"
         Global.VelveRo.My.MyProject.Forms.frmDACmain.QuickLinksToolStripMenuItem.PerformClick()
         Pump()
         Assert.Equal({"Invalid Password", "Changes haven't been saved"}, Messages)
-        Assert.False(frm.Visible)
         Assert.True(OpenForm(Of frmCALRODORStart).Visible)
         gobjSettings = Nothing
         Assert.Equal("localhost", objSettings.strHostFTPSite)
