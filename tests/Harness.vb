@@ -147,6 +147,8 @@ Public Module Harness
         For Each strFolder As String In {"IN", "OUT", "Devices", "DEVICES", "COPY"}
             Directory.CreateDirectory(Host(strFolder))
         Next
+        ' The distributor's host ignores case, and some methods send the folder upper-cased.
+        Process.Start("ln", "-s CALRODORExp " & FtpRoot & "/QDLS/CALRODOREXP").WaitForExit()
         objSettings.strHostFTPSite = "127.0.0.1"
         objSettings.strHostFTPPort = FtpPort.ToString
         objSettings.strHostUsername = FtpUser

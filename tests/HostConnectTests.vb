@@ -42,11 +42,9 @@ Public Class HostConnectTests
     End Sub
 
     ''' <summary>
-    ''' The Chilkat methods send the host folder upper-cased, and the local host is case-sensitive: the
-    ''' folder is offered as /QDLS/CALRODOREXP too (a link to the same folder) and the settings name it so.
+    ''' The Chilkat methods send the host folder upper-cased: the settings name it so.
     ''' </summary>
     Private Shared Sub UseUpperCaseFolder(ByVal frm As frmCALRODORHostConnect)
-        Run("ln", "-s CALRODORExp " & FtpRoot & "/QDLS/CALRODOREXP")
         frm.txtCALRODORFolder.Text = "/QDLS/CALRODOREXP"
         objSettings.strHostCALRODORFolder = frm.txtCALRODORFolder.Text
     End Sub
