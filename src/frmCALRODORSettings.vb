@@ -305,7 +305,8 @@ Public Class frmCALRODORSettings
                 Throw New Exception(Me.mstrError)
             End If
 
-            Me.LoadMain()
+            ' Opened from the main screen, which is still showing and closes after this dialog.
+            If Not mblnComingFromMain Then Me.LoadMain()
 
             Me.Close()
 
