@@ -1471,10 +1471,10 @@ Public Class frmCALRODORStart
             End If
 
             ' The first tick moves from 0 to 1, so reading starts at item 1. The index wraps back
-            ' to 1 once it reaches Count().
+            ' to 1 once it passes Count().
             mintTick += 1
             ' Reset the pointer if the next row is not available.
-            If mintTick >= mobjTickerData.Count() Then
+            If mintTick > mobjTickerData.Count() Then
                 mintTick = 1
             End If
 
