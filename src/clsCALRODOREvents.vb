@@ -2,7 +2,6 @@ Public Class clsCALRODOREvents
     Private mstrError As String = ""
     Private mstrEventLog As String = "CALRODORExpress"
     Private mobjEventLog As New System.Diagnostics.EventLog()
-    Private mblnWriteToLog As Boolean = True
 
     Public ReadOnly Property strEventLog() As String
         Get
@@ -26,12 +25,15 @@ Public Class clsCALRODOREvents
             Return mobjEventLog
         End Get 'objEventLog
     End Property 'ReadOnly Property objEventLog() As System.Diagnostics.EventLog
+    ''' <summary>
+    ''' The "write to log" setting of Host Connect, kept in objSettings.
+    ''' </summary>
     Public Property blnWriteToLog() As Boolean
         Get
-            Return mblnWriteToLog
+            Return objSettings.blnWriteToLog
         End Get
         Set(ByVal Value As Boolean)
-            mblnWriteToLog = Value
+            objSettings.blnWriteToLog = Value
         End Set
     End Property
     ''' <summary>
@@ -43,7 +45,7 @@ Public Class clsCALRODOREvents
         ' **
         Try
 
-            If mblnWriteToLog Then
+            If blnWriteToLog Then
                 objEventLog.WriteEntry(pstrMessage, pintType, pintEventID)
             End If
 
@@ -57,7 +59,7 @@ Public Class clsCALRODOREvents
         ' **
         Try
 
-            If mblnWriteToLog Then
+            If blnWriteToLog Then
 
                 ' Event ID 400 is written as a Warning and 500 as an Error. Any other ID is
                 ' written as Information.
