@@ -550,6 +550,11 @@ Module modDACglobals
             Dim strCD As String
             Dim strCDBC As String = ""
             strCD = ""
+            ' The code is looked up in the scans file; its item number is then filled from the
+            ' items file.
+            Dim objUPC As clsDACUPC = objSettings.objScans.FindUPC(tstrBarcode)
+            If objUPC.mstrItemNo = strNull Then Return False
+            Return FindItemInItemsFile(objUPC.mstrItemNo, "0", tobjitem)
         Catch e As Exception
             mstrError = e.Message
             Return False
@@ -593,8 +598,9 @@ Module modDACglobals
             End If
 
 
-            ' A missing item is recognised by strNull in strItemNum, not by Nothing.
-            If objItem.strItemNum <> strNull Then
+            ' A missing item comes back flagged blnNewItem, or with strNull in strItemNum when the
+            ' items file could not be searched.
+            If objItem.strItemNum <> strNull AndAlso Not objItem.blnNewItem Then
                 pobjItem.Copy(objItem)
                 ' Order fields start blank or "0" so that the caller fills them in.
                 pobjItem.strCR = " "
