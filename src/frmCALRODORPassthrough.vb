@@ -280,7 +280,7 @@ Public Class frmCALRODORPassthrough
                 End If
                 lblItemCnt.Text = CStr(mobjSelItems.intCount)
                 intPieceCount = 0
-                For i = 1 To mobjSelItems.intCount
+                For i = 0 To mobjSelItems.intCount - 1
                     If mobjSelItems.Item(i).strItemDesc = strNull Then
                         mobjSelItems.Item(i).strItemDesc = "Item Not In File"
                     End If
@@ -334,7 +334,7 @@ Public Class frmCALRODORPassthrough
                     End If
                     lblItemCnt.Text = CStr(mobjSelItems.intCount)
                     intPieceCount = 0
-                    For i = 1 To mobjSelItems.intCount
+                    For i = 0 To mobjSelItems.intCount - 1
                         If mobjSelItems.Item(i).strItemDesc = strNull Then
                             mobjSelItems.Item(i).strItemDesc = "Item Not In File"
                         End If
@@ -396,7 +396,7 @@ Public Class frmCALRODORPassthrough
                     End If
                     lblItemCnt.Text = CStr(mobjSelItems.intCount)
                     intPieceCount = 0
-                    For i = 1 To mobjSelItems.intCount
+                    For i = 0 To mobjSelItems.intCount - 1
                         If mobjSelItems.Item(i).strItemDesc = strNull Then
                             mobjSelItems.Item(i).strItemDesc = "Item Not In File"
                         End If
@@ -449,6 +449,8 @@ Public Class frmCALRODORPassthrough
             ' ClearUI sets mobjSelItems to Nothing before every retrieve, so it is rebuilt empty
             ' here.
             If mobjSelItems Is Nothing Then mobjSelItems = New clsDESelItems
+            ' Add needs the table, which LoadItems creates.
+            mobjSelItems.LoadItems()
             Dim objSelItem As New clsDESelItem
             'Create a new collection here so that we can add items to the collection
             'Run through the scancode collection & create the lines
@@ -480,14 +482,17 @@ Public Class frmCALRODORPassthrough
                             ' dropped with Continue For and the running quantity goes back to 0.
                             If blnFoundQ Then
                                 If Not blnProcessing Then
-                                    ' The first Q after an item starts the running quantity at
-                                    ' that Q's number, and later Q codes in the run add to it, so
-                                    ' Q20 then Q4 gives intTempQty 24. The text after the leading
-                                    ' Q goes through Val, so a non-numeric tail adds 0.
+                                    ' The first Q after an item sets the line to that Q's number
+                                    ' (the item scan already counted 1), and later Q codes in the
+                                    ' run add their own number, so Q20 then Q4 gives 24. The text
+                                    ' after the leading Q goes through Val, so a non-numeric tail
+                                    ' adds 0.
                                     intTempQty = CInt(Val(strNum.Substring(1, strNum.Length - 1)))
                                     blnProcessing = True
                                 Else
-                                    intTempQty = CInt(intTempQty + Val(strNum.Substring(1, strNum.Length - 1)))
+                                    ' One more than the Q's number, as the update below takes 1
+                                    ' off for the item scan.
+                                    intTempQty = CInt(Val(strNum.Substring(1, strNum.Length - 1)) + 1)
                                 End If
                             Else
                                 intTempQty = 0
@@ -529,6 +534,8 @@ Public Class frmCALRODORPassthrough
                         objSelItem.strCR = " "
                         objSelItem.strQty = "1"
                     End If
+                    ' Q codes count from the first item on.
+                    blnFoundQ = True
                 Else
                     'We found the initial Q
                     strStatus = objSelItem.strItemNum
@@ -542,14 +549,14 @@ Public Class frmCALRODORPassthrough
                 If FindItemInSelItems(strStatus, "0", objSelItem) Then
                     blnFound = True
                     'The item is in the collection
-                    For j = 1 To mobjSelItems.intCount
+                    For j = 0 To mobjSelItems.intCount - 1
                         If mobjSelItems.Item(j).strItemNum = objSelItem.strItemNum Then
                             'Check the unit
                             If mobjSelItems.Item(j).strUnit = objSelItem.strUnit Then
                                 ' Outside a Q run the line grows by intTempQty: 1 for a non-Code
                                 ' 39 scan and 0 for a Code 39 item number.
                                 If Not blnProcessing Then
-                                    mobjSelItems.Item(j).strQty = CStr(CDbl(mobjSelItems.Item(j).strQty) + intTempQty)
+                                    mobjSelItems.dtItems.Rows(j)("Qty") = CStr(CDbl(mobjSelItems.Item(j).strQty) + intTempQty)
                                 Else
                                     'If Q was first thenle's skip it
                                     If Val(mobjSelItems.Item(j).strQty) > 0 Then
@@ -557,11 +564,11 @@ Public Class frmCALRODORPassthrough
                                         ' intTempQty - 1 is added because the item scan itself
                                         ' already counted as 1. Example: a line at 1 followed by
                                         ' Q20 ends at 1 + 19 = 20.
-                                        mobjSelItems.Item(j).strQty = CStr(CDbl(mobjSelItems.Item(j).strQty) + (intTempQty - 1))  'Remember that the Q counts as 1
+                                        mobjSelItems.dtItems.Rows(j)("Qty") = CStr(CDbl(mobjSelItems.Item(j).strQty) + (intTempQty - 1))  'Remember that the Q counts as 1
                                     Else
                                         ' A zero or non-numeric quantity is replaced by the Q
                                         ' total rather than added to.
-                                        mobjSelItems.Item(j).strQty = CStr(intTempQty)
+                                        mobjSelItems.dtItems.Rows(j)("Qty") = CStr(intTempQty)
                                     End If
                                 End If
                                 Exit For
@@ -571,13 +578,13 @@ Public Class frmCALRODORPassthrough
                                     ' A matching item whose line still has unit "0" takes the
                                     ' quantity whatever unit was scanned.
                                     If Not blnProcessing Then
-                                        mobjSelItems.Item(j).strQty = CStr(CDbl(mobjSelItems.Item(j).strQty) + intTempQty)
+                                        mobjSelItems.dtItems.Rows(j)("Qty") = CStr(CDbl(mobjSelItems.Item(j).strQty) + intTempQty)
                                     Else
                                         'Item found so retain But the unit is missing
                                         If Val(mobjSelItems.Item(j).strQty) > 0 Then
-                                            mobjSelItems.Item(j).strQty = CStr(CDbl(mobjSelItems.Item(j).strQty) + (intTempQty - 1))  'Remember that the Q counts as 1
+                                            mobjSelItems.dtItems.Rows(j)("Qty") = CStr(CDbl(mobjSelItems.Item(j).strQty) + (intTempQty - 1))  'Remember that the Q counts as 1
                                         Else
-                                            mobjSelItems.Item(j).strQty = CStr(intTempQty)
+                                            mobjSelItems.dtItems.Rows(j)("Qty") = CStr(intTempQty)
                                         End If
                                     End If
                                     Exit For
@@ -591,6 +598,9 @@ Public Class frmCALRODORPassthrough
                     If blnFoundUnit Then
                         'We found the num but not the unit.
                     End If
+                Else
+                    'Not in the collection yet, so add the line.
+                    If Not ProcessOtherBarcodeTypes(strStatus, "0", objSelItem) Then Throw New Exception(mstrError)
                 End If
 
             Next
@@ -598,7 +608,7 @@ Public Class frmCALRODORPassthrough
             ' placeholders so that saving and display have values.
             lblItemCnt.Text = CStr(mobjSelItems.intCount)
             intPieceCount = 0
-            For i = 1 To mobjSelItems.intCount
+            For i = 0 To mobjSelItems.intCount - 1
                 If mobjSelItems.Item(i).strItemDesc = strNull Then
                     mobjSelItems.Item(i).strItemDesc = "Item Not In File"
                 End If
@@ -632,7 +642,7 @@ Public Class frmCALRODORPassthrough
             ' most 15 characters.
             If FindBarcodeInSelItems(pstrBarcode, "0", pobjItem) Then
                 'Found the barcode in the collection
-                pobjItem.strQty = CStr(Val(pobjItem.strQty) + 1)
+                mobjSelItems.UpdateQty(pobjItem.strItemNum, pobjItem.strUnit, "1")
             ElseIf FindBarcodeInScansFile(pstrBarcode, pobjItem) Then
                 'Found in the scan codes file
                 If pobjItem.strQty = strNull Then
@@ -645,7 +655,7 @@ Public Class frmCALRODORPassthrough
                     ' has a quantity is only incremented, so it is not added twice.
                     mobjSelItems.Add(pobjItem)
                 Else
-                    pobjItem.strQty = CStr(Val(pobjItem.strQty) + 1)
+                    mobjSelItems.UpdateQty(pobjItem.strItemNum, pobjItem.strUnit, "1")
                 End If
             Else
                 'Create a new one 
@@ -700,7 +710,8 @@ Public Class frmCALRODORPassthrough
 
         Try
             objItem = New clsDESelItem
-            Return False
+            ' Lines of items not in the files carry the scanned barcode as their item number.
+            Return FindItemInSelItems(strBarcode, strUnit, pobjItem)
         Catch ex As Exception
             mstrError = ex.Message
             Return False
@@ -714,6 +725,14 @@ Public Class frmCALRODORPassthrough
         Try
             objItem = New clsDESelItem
             j = -1
+            ' The first line of the item; the caller compares the units.
+            For j = 0 To mobjSelItems.intCount - 1
+                objItem = mobjSelItems.Item(j)
+                If objItem.strItemNum = strBarcode Then
+                    pobjItem = objItem
+                    Return True
+                End If
+            Next
             Return False
         Catch ex As Exception
             mstrError = ex.Message
@@ -773,7 +792,14 @@ Public Class frmCALRODORPassthrough
                 Return False
             End If
             pobjItem = New clsDESelItem
-            Return False
+            Dim objDEItem As clsDEItem = mobjItems.FindItem(strBarcode)
+            If objDEItem.strItemNum = strNull Then Return False
+            pobjItem.Copy(objDEItem)
+            pobjItem.strCR = " "
+            pobjItem.strPrice = "0"
+            pobjItem.strQty = "0"
+            pobjItem.strUnit = "0"
+            Return True
         Catch ex As Exception
             mstrError = ex.Message
             Return False
@@ -802,7 +828,7 @@ Public Class frmCALRODORPassthrough
             ' before SaveData runs.
             objOrd.mstrOrderItemCnt = lblItemCnt.Text
             objOrd.mstrOrderPieceCnt = lblPieceCnt.Text
-            If objOrd.SaveOrder(mobjSelItems) = False Then Throw New Exception(objSettings.strError)
+            If objOrd.SaveOrder(mobjSelItems) = False Then Throw New Exception(objOrd.mstrError)
             strMessage("Saved order number " & lblSeqNo.Text & ". ")
             ' Settings are persisted only after SaveOrder succeeds. A failed save leaves the
             ' in-memory counter incremented but the settings file unchanged.
@@ -1017,7 +1043,7 @@ Public Class frmCALRODORPassthrough
                 Else
                     LoadDataFromUINoPrefix()
                 End If
-                If objSettings.ExportToPDF(objSettings.strPDFFilename) = False Then mstrMessage += "Could not export " & sender.focuseditem.text & "."
+                If objSettings.ExportToPDF(objSettings.strPDFFilename) = False Then mstrMessage += "Could not export " & objSettings.strPDFFilename & "."
                 If mstrMessage.Length > 0 Then MsgBox(mstrMessage)
             End If
         Catch ex As Exception
