@@ -295,6 +295,9 @@ Public Class clsPDFReport
     ''' </summary>
     Public Function getQtyBarcodeFile(ByVal pstrQty As String, ByVal pstrFilename As String) As String
         Try
+            ' The image is saved and read back by the native graphics library, which takes the
+            ' path as it is, so the folder separators are made the system's own.
+            pstrFilename = pstrFilename.Replace("\"c, IO.Path.DirectorySeparatorChar)
             If IO.File.Exists(pstrFilename) Then
                 Return pstrFilename
             End If
