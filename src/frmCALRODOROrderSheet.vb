@@ -7,7 +7,8 @@ Public Class frmCALRODOROrderSheet
     Private mstrError As String = ""
     Private mstrMessage As String = ""
     Private mobjOrderSheets As clsDOOrderSheets
-    Private mobjSheet As clsDOOrderSheet
+    ' An empty sheet until one is chosen, as binding the filters runs FilterGrid first.
+    Private mobjSheet As New clsDOOrderSheet
 
     Private Sub frmCALRODOROrderSheet_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
@@ -45,10 +46,10 @@ Public Class frmCALRODOROrderSheet
     Private Sub LoadSheets()
         Try
             mobjOrderSheets.LoadSheets()
-            cboOrderSheet.DataSource = mobjOrderSheets.dtSheets
+            ' The display member comes first, so binding selects the first sheet by its name and
+            ' raises SelectedIndexChanged, which loads it into the grid.
             cboOrderSheet.DisplayMember = "Name"
-            ' Setting index 0 raises SelectedIndexChanged, which loads the first sheet into the
-            ' grid.
+            cboOrderSheet.DataSource = mobjOrderSheets.dtSheets
             If cboOrderSheet.Items.Count > 0 Then cboOrderSheet.SelectedIndex = 0
         Catch ex As Exception
             mstrError = ex.Message
