@@ -326,10 +326,10 @@ Public Class clsPDFReport
             gif = gif.Replace(".", "")
             gif = gif.Replace(":", "")
             Try
-                bmp.Save(pstrFilename.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Gif)
+                bmp.Save(pstrFilename, System.Drawing.Imaging.ImageFormat.Gif)
             Catch ex As Exception
                 pstrFilename = pstrFilename.Replace(".gif", gif & ".gif")
-                bmp.Save(pstrFilename.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Gif)
+                bmp.Save(pstrFilename, System.Drawing.Imaging.ImageFormat.Gif)
             End Try
             g.Dispose()
             bmp.Dispose()

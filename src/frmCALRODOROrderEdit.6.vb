@@ -121,7 +121,7 @@ Partial Public Class frmCALRODOROrderEdit
 
 
                 If Not (objSettings.ExportToPDF(objSettings.strPDFOrder)) Then
-                    mstrMessage += "Could not export " & sender.focuseditem.text & "."
+                    mstrMessage += "Could not export " & objSettings.strPDFOrder & "."
                 End If
 
                 If mstrMessage.Length > 0 Then
