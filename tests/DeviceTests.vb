@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 
 ''' <summary>
 ''' Collection Device screen, Pass-through and order sheets, with the device stand-ins.
@@ -307,46 +306,4 @@ Public Class DeviceTests
     End Sub
 #End Region
 
-#Region "Telxon port"
-    <DllImport("__Internal")>
-    Private Shared Sub mono_dllmap_insert(ByVal image As IntPtr, ByVal dll As String, ByVal func As String, ByVal tdll As String, ByVal tfunc As String)
-    End Sub
-    Private Shared mblnPtyAccepted As Boolean = False
-
-    ''' <summary>
-    ''' A pseudo-terminal pair from socat: one end linked as pstrName in the working folder, where
-    ''' Mono opens a port of that name, the other at pstrOther for the test to write into. Mono 6.8
-    ''' takes only EINVAL from a pseudo-terminal's modem-line ioctl as "not a serial line", while
-    ''' Linux 5.13 and later answer ENOTTY, so for this process its DTR/RTS call (set_signal) is
-    ''' mapped to libc's abs, which returns the descriptor, i.e. success; the README's
-    ''' ~/.mono/config entry does the same for a person.
-    ''' </summary>
-    Private Shared Function PseudoSerialPort(ByVal pstrName As String, ByVal pstrOther As String) As IDisposable
-        If Not mblnPtyAccepted Then
-            mono_dllmap_insert(IntPtr.Zero, "MonoPosixHelper", "set_signal", "libc.so.6", "abs")
-            mono_dllmap_insert(IntPtr.Zero, "MonoPosixHelper", Nothing, "libMonoPosixHelper.so", Nothing)
-            mblnPtyAccepted = True
-        End If
-        Dim strLink As String = Path.Combine(Directory.GetCurrentDirectory(), pstrName)
-        Dim objSocat = Process.Start(New ProcessStartInfo("socat", String.Format("pty,raw,echo=0,link={0} pty,raw,echo=0,link={1}", strLink, pstrOther)) With {.UseShellExecute = False})
-        Assert.True(WaitFor(Function() File.Exists(strLink) AndAlso File.Exists(pstrOther)), "socat did not start")
-        Return New Disposer(Sub()
-                                If Not objSocat.HasExited Then objSocat.Kill()
-                                objSocat.WaitForExit()
-                                File.Delete(strLink)
-                                File.Delete(pstrOther)
-                            End Sub)
-    End Function
-
-    Private Class Disposer
-        Implements IDisposable
-        Private ReadOnly mact As Action
-        Public Sub New(ByVal pact As Action)
-            mact = pact
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            mact()
-        End Sub
-    End Class
-#End Region
 End Class

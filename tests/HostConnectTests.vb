@@ -240,11 +240,8 @@ Public Class HostConnectTests
     <Fact>
     Public Sub HelpOpensTheHostConnectPdf()
         Dim frm = OpenScreen(False)
-        'run as a program its folder ends with a separator; the test run's app domain leaves it off
-        objSettings.strInstallPath &= "/"
         frm.btnHelp.PerformClick()
-        'found and handed to Process.Start, which under Mono cannot open a PDF ("Access denied")
-        Assert.NotEqual("Help file has not been installed.", Status())
+        Assert.True(WaitFor(Function() Opened().Any(Function(f) f.EndsWith("/DEHelp/DEHostConnect.pdf"))))
     End Sub
 
     <Fact>

@@ -111,13 +111,11 @@ Public Class MainTests
     Public Sub InitialSettingsTestActivateInitializeAndSaveOpenTheMainWindow()
         UseHost()
         objSettings.intUploadMethodIndex = 3
-        ' The test host's BaseDirectory lacks the closing separator the program's start has.
-        objSettings.strInstallPath = gstrInstallPath & "/"
         Dim frm As New frmCALRODORSettings
         frm.Show()
         Pump()
         frm.btnHelp.PerformClick()
-        Assert.NotEqual("Help file has not been installed.", frm.lblMessage.Text)
+        Assert.True(WaitFor(Function() Opened().Any(Function(f) f.EndsWith("/DEHelp/DEActivate.pdf"))))
         Dim blnMainShown As Boolean = False
         WhenShown(Of frmDACmain)(Sub(m)
                                      blnMainShown = m.Visible
@@ -402,10 +400,9 @@ Public Class MainTests
 
     <Fact>
     Public Sub StartHelpFindsItsPdf()
-        objSettings.strInstallPath = gstrInstallPath & "/"
-        Dim frmMain As frmDACmain = OpenMain()
+        OpenMain()
         Start.btnHelp.PerformClick()
-        Assert.NotEqual("Help file has not been installed.", frmMain.lblMessage.Text)
+        Assert.True(WaitFor(Function() Opened().Any(Function(f) f.EndsWith("/DEHelp/DEStart.pdf"))))
     End Sub
 
     <Fact>
@@ -414,17 +411,20 @@ Public Class MainTests
         objSettings.intLastOrderNumber = 45
         OpenMain()
         Assert.True(Start.btnTelxon.Visible)
-        ' Mono cannot open a pseudo-terminal as a serial port (setting RTS fails), so the
-        ' transmission is handed to the dialog's ImportOrders as its read timer hands it on.
+        objSettings.strColDevPort = "7"
+        Dim strOther As String = Path.Combine(Path.GetTempPath(), "telxon-" & Process.GetCurrentProcess().Id)
         Dim strShown As String = ""
         WhenShown(Of diaCALRODORTelxonImport)(Sub(f)
-                                                  Dim strData As String = "#" & String.Join("^", OrderLines("123456").Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)) & "!"
-                                                  f.GetType().GetMethod("ImportOrders", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {strData})
+                                                  f.btnReceive.PerformClick()
+                                                  WaitFor(Function() Not f.tmrRead.Enabled)
                                                   strShown = String.Join("|", f.lbxCommMessages.Items.Cast(Of Object))
                                                   f.Close()
                                               End Sub)
-        Start.btnTelxon.PerformClick()
-        Assert.Equal("Orders received.", strShown)
+        Using objPort = PseudoSerialPort("COM7", strOther)
+            File.WriteAllText(strOther, "#" & String.Join("^", OrderLines("123456").Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)) & "!")
+            Start.btnTelxon.PerformClick()
+        End Using
+        Assert.EndsWith("Orders received.", strShown)
         Assert.StartsWith("H001234000046O", Orders())
         Assert.Equal("false:000046", Rows(Start.dgOrders))
     End Sub

@@ -289,10 +289,8 @@ Public Class ModeSettingsTests
     <Fact>
     Public Sub HelpOpensTheModeSettingsPdfAndSaysSoWhenItIsMissing()
         Dim frm = OpenModeSettings()
-        ' The program's own folder ends with a separator when VelveRo.exe runs; the test runner's does not.
-        objSettings.strInstallPath = gstrInstallPath & "/"
         frm.btnHelp.PerformClick()
-        Assert.NotEqual("Help file has not been installed.", Status(frm))
+        Assert.True(WaitFor(Function() Opened().Any(Function(f) f.EndsWith("/DEHelp/DEModeSettings.pdf"))))
 
         objSettings.strInstallPath = Path.GetTempPath() & "nohelp/"
         frm.btnHelp.PerformClick()

@@ -27,14 +27,4 @@ Public Class RunTests
         Assert.False(frmHost.Visible)
         Assert.True(OpenForm(Of frmCALRODORCollectDevice)().Visible)
     End Sub
-
-    <Fact>
-    Public Sub HelpOpensTheShippedDocument()
-        Dim frmSettings As New frmCALRODORSettings With {.mblnComingFromMain = True}
-        frmSettings.Show()
-        frmSettings.btnHelp.PerformClick()
-        Assert.True(WaitFor(Function() Opened().Length > 0), frmSettings.lblMessage.Text)
-        Assert.Equal(gstrInstallPath.Replace("\", "/") & "DEHelp/DEActivate.pdf", Opened()(0))
-        Assert.True(File.Exists(Opened()(0)))
-    End Sub
 End Class
