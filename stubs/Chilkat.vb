@@ -137,19 +137,6 @@ Namespace Chilkat
 
 #Region " Connection "
 
-        ''' <summary>
-        ''' Runs one FluentFTP call on the thread pool and waits for it. Only FluentFTP's async calls are
-        ''' used: under Mono its synchronous socket reads now and then let a thread-pool thread set an
-        ''' already closed wait handle, which ends the whole process.
-        ''' </summary>
-        Private Shared Sub RunSync(ByVal pfunCall As Func(Of Task))
-            Task.Run(pfunCall).GetAwaiter().GetResult()
-        End Sub
-
-        Private Shared Function RunSyncResult(Of T)(ByVal pfunCall As Func(Of Task(Of T))) As T
-            Return Task.Run(pfunCall).GetAwaiter().GetResult()
-        End Function
-
         Private ReadOnly Property IsConnected() As Boolean
             Get
                 Return mobjClient IsNot Nothing AndAlso mobjClient.IsConnected
