@@ -213,19 +213,6 @@ Namespace Chilkat
             EndClient(objClient)
         End Sub
 
-        ''' <summary>
-        ''' Says QUIT (through the async call) while the session is open, then frees the client.
-        ''' </summary>
-        Private Shared Sub EndClient(ByVal pobjClient As FtpClient)
-            Try
-                If pobjClient.IsConnected Then RunSync(Function() pobjClient.DisconnectAsync())
-            Catch ex As Exception
-                'the session is being dropped anyway
-            Finally
-                pobjClient.Dispose()
-            End Try
-        End Sub
-
         Private Function ConnectedClient() As FtpClient
             If Not IsConnected Then
                 Throw New Exception("Not connected to an FTP server.")

@@ -1,5 +1,6 @@
 ' Part of the FTP stand-ins (Chilkat.vb, EnterpriseDT.vb): how they call FluentFTP.
 Imports System.Threading.Tasks
+Imports FluentFTP
 
 Friend Module FtpSync
 
@@ -15,5 +16,18 @@ Friend Module FtpSync
     Friend Function RunSyncResult(Of T)(ByVal pfunCall As Func(Of Task(Of T))) As T
         Return Task.Run(pfunCall).GetAwaiter().GetResult()
     End Function
+
+    ''' <summary>
+    ''' Says QUIT (through the async call) while the session is open, then frees the client.
+    ''' </summary>
+    Friend Sub EndClient(ByVal pobjClient As FtpClient)
+        Try
+            If pobjClient.IsConnected Then RunSync(Function() pobjClient.DisconnectAsync())
+        Catch ex As Exception
+            'the session is being dropped anyway
+        Finally
+            pobjClient.Dispose()
+        End Try
+    End Sub
 
 End Module
