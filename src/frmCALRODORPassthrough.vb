@@ -1,4 +1,4 @@
-Option Explicit On
+﻿Option Explicit On
 ''' <summary>
 ''' Pass-through ordering screen. It reads barcodes from a scanner, a text file or a CSV file and
 ''' builds order lines in mobjSelItems. It then saves the order, can send it and clear the source,
@@ -498,6 +498,12 @@ Public Class frmCALRODORPassthrough
                                 intTempQty = 0
                                 Continue For
                             End If
+                        ElseIf strNum.Substring(0, 1) = "U" Then
+                            ' A U code sets the unit of the item scanned before it.
+                            For j = 0 To mobjSelItems.intCount - 1
+                                If mobjSelItems.Item(j).strItemNum = objSelItem.strItemNum Then mobjSelItems.dtItems.Rows(j)("Unit") = CStr(Val(strNum.Substring(1)))
+                            Next
+                            Continue For
                         Else
                             intTempQty = 0
                             blnProcessing = False

@@ -192,6 +192,15 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub RetrieveGivesTheItemBeforeAUnitCodeThatUnitAndTheFollowingQuantity()
+        CustomerData(1)
+        File.WriteAllLines(gstrCALRODORPath & "\DEItems.txt", {"012345678905", "U2", "Q3"})
+        PassThrough().btnGetLines.PerformClick()
+
+        Assert.Equal({"I123456       003+20000000  "}, OrderLines(Orders().Single()))
+    End Sub
+
+    <Fact>
     Public Sub RetrieveCsvWithSendUploadsTheOrderAndClearDeletesTheFile()
         UseHost()
         CustomerData(2)
