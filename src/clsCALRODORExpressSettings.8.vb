@@ -754,7 +754,8 @@ Partial Public Class clsCALRODORExpressSettings
   End Property
   ''' <summary>
   ''' Reads LastOrderNumber through LoadRegistryValue. A value CInt cannot convert throws, lands in
-  ''' the Catch and returns False, and the getter then falls back to its fixed number.
+  ''' the Catch and returns False, and the getter then falls back to its fixed number. The default
+  ''' -1 that a new install stores counts as 0, so its first order takes number 1.
   ''' </summary>
   Public Function LoadDACordSettings() As Boolean
     Dim strProcedure As String = ""
@@ -768,7 +769,7 @@ Partial Public Class clsCALRODORExpressSettings
       If Not LoadRegistryValue("LastOrderNumber", strApplicationSetting, mintLastOrderNumber, mstrError) Then
         Throw New Exception(mstrError)
       End If
-      mintLastOrderNumber = CInt(strApplicationSetting)
+      mintLastOrderNumber = Math.Max(CInt(strApplicationSetting), 0)
       mstrMessage = "Settings loaded."
       Return True
     Catch ex As System.Exception

@@ -245,6 +245,24 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub OrdersOnANewInstallTakeOneNumberAfterAnother()
+        objSettings.strCustNo = "001234"
+        objSettings.intScanType = enumScanType.inteCSVFile
+        PutOrder("H001234000099O00100005.ORD")
+        Dim frmMain As frmDACmain = OpenMain()
+        ClickCell(Start.dgOrders, 2, 0, MouseButtons.Right)
+        File.WriteAllText(objSettings.strPathFileLoadCSV, "555,UPC-A")
+        frmMain.PassthroughToolStripMenuItem.PerformClick()
+        Dim frm As frmCALRODORPassthrough = OpenForm(Of frmCALRODORPassthrough)()
+        frm.chkSend.Checked = False
+        frm.chkClear.Checked = False
+        frm.btnGetLines.PerformClick()
+        frm.btnGetLines.PerformClick()
+        Start.CopyToolStripMenuItem.PerformClick()
+        Assert.Equal({"H001234000003O00100005.ORD", "H001234000099O00100005.ORD", "X001234000001O00100001.ORD", "X001234000002O00100001.ORD"}, Orders().Split(","c))
+    End Sub
+
+    <Fact>
     Public Sub SendUploadsTheReadyOrdersAsOneFileAndMarksThemSent()
         Salesman()
         PutOrder("X001234000001O00100005.ORD", "111111")
