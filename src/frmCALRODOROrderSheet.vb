@@ -78,20 +78,18 @@ Public Class frmCALRODOROrderSheet
                     ' Only ALL and unknown codes bind the sheet table itself.
                     dgOS.DataSource = mobjSheet.dtSheet
                 Case "CUR"
-                    ' CopyToDataTable gives a detached copy, so edits in a filtered view change
-                    ' the copy, and Save gets that copy. It throws when no row matches, leaving
-                    ' the previous grid in place.
-                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0").CopyToDataTable
+                    ' A view of the sheet table, so edits in a filtered view change the sheet.
+                    dgOS.DataSource = New DataView(mobjSheet.dtSheet, "TOTINV > 0", "", DataViewRowState.CurrentRows)
                 Case "DIS"
-                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV = 0 AND LYRQTY > 0 ").CopyToDataTable
+                    dgOS.DataSource = New DataView(mobjSheet.dtSheet, "TOTINV = 0 AND LYRQTY > 0 ", "", DataViewRowState.CurrentRows)
                 Case "NEW"
-                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0 AND LYRQTY = 0 ").CopyToDataTable
+                    dgOS.DataSource = New DataView(mobjSheet.dtSheet, "TOTINV > 0 AND LYRQTY = 0 ", "", DataViewRowState.CurrentRows)
                 Case "SBL"
-                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0 AND MINQTY = MAXQTY").CopyToDataTable
+                    dgOS.DataSource = New DataView(mobjSheet.dtSheet, "TOTINV > 0 AND MINQTY = MAXQTY", "", DataViewRowState.CurrentRows)
                 Case "INC"
-                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0 AND LYRQTY > 0 AND LYRQTY < YTDQTY").CopyToDataTable
+                    dgOS.DataSource = New DataView(mobjSheet.dtSheet, "TOTINV > 0 AND LYRQTY > 0 AND LYRQTY < YTDQTY", "", DataViewRowState.CurrentRows)
                 Case "DEC"
-                    dgOS.DataSource = mobjSheet.dtSheet.Select("TOTINV > 0 AND LYRQTY > 0 AND LYRQTY > YTDQTY").CopyToDataTable
+                    dgOS.DataSource = New DataView(mobjSheet.dtSheet, "TOTINV > 0 AND LYRQTY > 0 AND LYRQTY > YTDQTY", "", DataViewRowState.CurrentRows)
                 Case Else
                     dgOS.DataSource = mobjSheet.dtSheet
 
@@ -156,7 +154,7 @@ Public Class frmCALRODOROrderSheet
 
             ' Pushes the cell being edited into the data source so Save sees it.
             dgOS.CommitEdit(DataGridViewDataErrorContexts.Commit)
-            blResult = mobjSheet.Save(dgOS.DataSource)
+            blResult = mobjSheet.Save(mobjSheet.dtSheet)
             If Not blResult Then
                 Throw New Exception(objSettings.strError)
             End If

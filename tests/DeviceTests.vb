@@ -275,28 +275,45 @@ Public Class DeviceTests
         If objError IsNot Nothing Then Throw New Exception("Order Sheet", objError)
     End Sub
 
-    <Fact>
-    Public Sub OrderSheetListsFiltersAndSavesTheSheet()
+    ''' <summary>Customer 001234 with the order sheet WEEK1.OSH of three items.</summary>
+    Private Shared Function WeekSheet() As String
         CustomerData(1)
         Directory.CreateDirectory(objSettings.strOrderSheetPath)
         File.WriteAllLines(objSettings.strOrderSheetPath & "\WEEK1.OSH", {"LINE,ITEM,DESC,TOTINV,YTDQTY,LYRQTY,MINQTY,MAXQTY,QTY",
             "1,123456,Widget,5,10,4,1,2,0", "2,200001,Gadget,0,0,3,1,1,0", "3,300001,Sprocket,2,1,0,1,1,0"})
+        Return objSettings.strOrderSheetPath & "\WEEK1.OSH"
+    End Function
+
+    <Fact>
+    Public Sub OrderSheetListsFiltersAndSavesTheSheet()
+        Dim strSheet As String = WeekSheet()
         Dim colSheets As New List(Of String), intCur, intDis, intNew As Integer
         SheetDialog(Sub(f)
                         colSheets.AddRange(f.cboOrderSheet.Items.Cast(Of DataRowView).Select(Function(r) CStr(r(0))))
                         f.cboOSDisplay.SelectedIndex = 1 ' CUR
-                        intCur = CType(f.dgOS.DataSource, DataTable).Rows.Count
+                        intCur = f.dgOS.Rows.Count
                         f.cboOSDisplay.SelectedIndex = 2 ' DIS
-                        intDis = CType(f.dgOS.DataSource, DataTable).Rows.Count
+                        intDis = f.dgOS.Rows.Count
                         f.cboOSDisplay.SelectedIndex = 3 ' NEW
-                        intNew = CType(f.dgOS.DataSource, DataTable).Rows.Count
+                        intNew = f.dgOS.Rows.Count
                         f.cboOSDisplay.SelectedIndex = 0 ' ALL
                         CType(f.dgOS.DataSource, DataTable).Rows(0)("QTY") = 6
                         f.btnSave.PerformClick()
                     End Sub)
         Assert.Equal({"WEEK1.OSH"}, colSheets)
         Assert.Equal({2, 1, 1}, {intCur, intDis, intNew})
-        Assert.Equal("1,123456,Widget,5,10,4,1,2,6", File.ReadAllLines(objSettings.strOrderSheetPath & "\WEEK1.OSH")(1))
+        Assert.Equal("1,123456,Widget,5,10,4,1,2,6", File.ReadAllLines(strSheet)(1))
+    End Sub
+
+    <Fact>
+    Public Sub OrderSheetSavedUnderAFilterKeepsEveryRowAndTheQuantityTyped()
+        Dim strSheet As String = WeekSheet()
+        SheetDialog(Sub(f)
+                        f.cboOSDisplay.SelectedIndex = 1 ' CUR
+                        f.dgOS.Rows(1).Cells("QTY").Value = 7
+                        f.btnSave.PerformClick()
+                    End Sub)
+        Assert.Equal({"1,123456,Widget,5,10,4,1,2,0", "2,200001,Gadget,0,0,3,1,1,0", "3,300001,Sprocket,2,1,0,1,1,7"}, File.ReadAllLines(strSheet).Skip(1))
     End Sub
 
     <Fact>
