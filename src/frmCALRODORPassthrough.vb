@@ -1049,6 +1049,7 @@ Public Class frmCALRODORPassthrough
                 Else
                     LoadDataFromUINoPrefix()
                 End If
+                mstrMessage = ""
                 If objSettings.ExportToPDF(objSettings.strPDFFilename) = False Then mstrMessage += "Could not export " & objSettings.strPDFFilename & "."
                 If mstrMessage.Length > 0 Then MsgBox(mstrMessage)
             End If

@@ -252,6 +252,20 @@ Public Class DeviceTests
         Assert.True(File.Exists(objSettings.strLocalExportPath & "\Q900.gif"))
         Assert.All(Messages, Sub(m) Assert.StartsWith("Could not export ", m))
     End Sub
+
+    <Fact>
+    Public Sub QuantitySheetReportsAFailedExportOnlyForThatPrint()
+        CustomerData(1)
+        ' A folder where the PDF goes makes the first export fail.
+        Directory.CreateDirectory(objSettings.strPDFFilename)
+        Dim frm = PassThrough()
+        frm.btnPrint.PerformClick()
+        Directory.Delete(objSettings.strPDFFilename)
+        frm.btnPrint.PerformClick()
+
+        Assert.True(File.Exists(objSettings.strPDFFilename))
+        Assert.Equal({"Could not export " & objSettings.strPDFFilename & "."}, Messages)
+    End Sub
 #End Region
 
 #Region "Order sheets"
