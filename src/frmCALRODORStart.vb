@@ -638,10 +638,11 @@ Public Class frmCALRODORStart
 
             ' File path for the filenames.
             Dim strOldPathFilename As String = objSettings.strLocalExportPath() & "\" & mstrSelOrderFilename
-            ' The new name is the selected name with every occurrence of the selected sequence
-            ' text replaced. The leading X or H is kept, so a copy of a ready order is also ready
-            ' to send. Example: last order 45 gives 46, which becomes "    46" and then "000046".
-            Dim strNewPathFilename As String = objSettings.strLocalExportPath() & "\" & mstrSelOrderFilename.Replace(mstrSelOrderNo, strNewOrdno)
+            ' The new name is the selected name with its order number (after the status and
+            ' customer) replaced. The leading X or H is kept, so a copy of a ready order is also
+            ' ready to send. Example: last order 45 gives 46, which becomes "    46" and then
+            ' "000046".
+            Dim strNewPathFilename As String = objSettings.strLocalExportPath() & "\" & mstrSelOrderFilename.Remove(7, 6).Insert(7, strNewOrdno)
 
             ' Copy and rename the file to the Export Folder to transmit.
             IO.File.Copy(strOldPathFilename, strNewPathFilename)

@@ -245,6 +245,16 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub CopyChangesOnlyTheOrderNumberInTheName()
+        PutOrder("H000043000043O00100005.ORD")
+        objSettings.intLastOrderNumber = 45
+        OpenMain()
+        ClickCell(Start.dgOrders, 2, 0, MouseButtons.Right)
+        Start.CopyToolStripMenuItem.PerformClick()
+        Assert.Equal("H000043000043O00100005.ORD,H000043000046O00100005.ORD", Orders())
+    End Sub
+
+    <Fact>
     Public Sub OrdersOnANewInstallTakeOneNumberAfterAnother()
         objSettings.strCustNo = "001234"
         objSettings.intScanType = enumScanType.inteCSVFile
