@@ -517,12 +517,12 @@ Partial Public Class clsCALRODORExpressSettings
             If Val(objSettings.strCustNo) > 0 Then
                 'change the mode
                 If blnCorporateMode Then
-                    ' A customer number gives mode 2 in corporate mode and mode 0 otherwise.
+                    ' A customer number gives mode 2 in corporate mode and mode 1 otherwise.
                     ' Without a customer number, a blank salesman number gives mode 1 and anything
                     ' else gives mode 0.
                     objSettings.intModeIndex = 2
                 Else
-                    objSettings.intModeIndex = 0
+                    objSettings.intModeIndex = 1
                 End If
 
                 If ImportCustomerDeviceFile(pblnDebug) Then

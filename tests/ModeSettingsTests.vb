@@ -258,6 +258,18 @@ Public Class ModeSettingsTests
     End Sub
 
     <Fact>
+    Public Sub ActivateKeepsACustomerInstallWithAStoredSalesmanNumberInCustomerMode()
+        objSettings.strSlsmnNo = "000012"
+        StoreCustomerAccount()
+        Dim frm = OpenModeSettings()
+        File.WriteAllText(Host("Devices/C001234A.DAT"), "Device Code Data File" & vbCrLf)
+        File.WriteAllLines(Host("Devices/Customer.INI"), {"[Mode Settings]"})
+        frm.btnActivate.PerformClick()
+        Assert.Equal({"Account activated and settings initialized."}, Messages)
+        Assert.Equal(1, NextRun().intModeIndex)
+    End Sub
+
+    <Fact>
     Public Sub LeavingWithChangesAsksToSaveCancelStoresNothingAndExitHides()
         Dim frm = OpenModeSettings()
         Dim frmMain As frmDACmain = Global.VelveRo.My.MyProject.Forms.frmDACmain
