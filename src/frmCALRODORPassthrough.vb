@@ -1,4 +1,4 @@
-﻿Option Explicit On
+Option Explicit On
 ''' <summary>
 ''' Pass-through ordering screen. It reads barcodes from a scanner, a text file or a CSV file and
 ''' builds order lines in mobjSelItems. It then saves the order, can send it and clear the source,
