@@ -498,6 +498,12 @@ Public Class frmCALRODORPassthrough
                                 intTempQty = 0
                                 Continue For
                             End If
+                        ElseIf strNum.Substring(0, 1) = "U" Then
+                            ' A U code sets the unit of the item scanned before it.
+                            For j = 0 To mobjSelItems.intCount - 1
+                                If mobjSelItems.Item(j).strItemNum = objSelItem.strItemNum Then mobjSelItems.dtItems.Rows(j)("Unit") = CStr(Val(strNum.Substring(1)))
+                            Next
+                            Continue For
                         Else
                             intTempQty = 0
                             blnProcessing = False
@@ -1043,6 +1049,7 @@ Public Class frmCALRODORPassthrough
                 Else
                     LoadDataFromUINoPrefix()
                 End If
+                mstrMessage = ""
                 If objSettings.ExportToPDF(objSettings.strPDFFilename) = False Then mstrMessage += "Could not export " & objSettings.strPDFFilename & "."
                 If mstrMessage.Length > 0 Then MsgBox(mstrMessage)
             End If
