@@ -734,9 +734,10 @@ Public Class frmCALRODORLabels
                     End If
 
                     ' The choice is kept; while mblnLoading is set, cboUnit_SelectedIndexChanged
-                    ' does not call LoadLabelDataGrid again.
+                    ' does not call LoadLabelDataGrid again, so the label takes this item's unit here.
                     cboUnit.SelectedIndex = Math.Min(intUnitIndex, cboUnit.Items.Count - 1)
                     mblnLoading = False
+                    LoadLabelData(mobjSLItem, mobjLabelData, mintUnitToPrint, txtPrice.Text)
                 End If
 
                 Try

@@ -65,13 +65,19 @@ Public Class LabelTests
         Return sb.Append("</root>").ToString
     End Function
 
-    ''' <summary>Item 123456 in ITEMS.DAT: units EA (UPC 012345678905) and CS (UPC 112345678902), standard selling unit 2.</summary>
+    ''' <summary>
+    ''' ITEMS.DAT: item 123456 with units EA (UPC 012345678905) and CS (UPC 112345678902), standard
+    ''' selling unit 2, and item 234567 with EA 023456789011 and CS 123456789018, standard unit 1.
+    ''' </summary>
     Private Shared Sub PutItems()
-        Dim strFields As String() = {"IB", "", "123456", "Shelf Bracket", "EA", "CS", "", "", "Y", "Y", "", "", "1", "12", "", "", "012345678905", "112345678902", "", "",
-                                     "12 PK", "", "", "", "", "", "", "A", "2"}
         Directory.CreateDirectory(objSettings.strLocalImportPath)
-        File.WriteAllText(objSettings.strItemPathFile, String.Concat(strFields.Select(Function(s, i) s.PadRight(CInt(strIDTColumnLength(i))))) & vbCrLf)
+        File.WriteAllText(objSettings.strItemPathFile, ItemLine("123456", "012345678905", "112345678902", "2") & vbCrLf & ItemLine("234567", "023456789011", "123456789018", "1") & vbCrLf)
     End Sub
+    Private Shared Function ItemLine(no$, upc1$, upc2$, std$) As String
+        Dim strFields As String() = {"IB", "", no, "Shelf Bracket", "EA", "CS", "", "", "Y", "Y", "", "", "1", "12", "", "", upc1, upc2, "", "",
+                                     "12 PK", "", "", "", "", "", "", "A", std}
+        Return String.Concat(strFields.Select(Function(s, i) s.PadRight(CInt(strIDTColumnLength(i)))))
+    End Function
 
     Private Const Letter2x2 As String = "RSLs2x2.xml"
     Private Const Printer2x1 As String = "RSLs2x1.xml"
@@ -91,6 +97,16 @@ Public Class LabelTests
         frm.FillLabelsCBO(frm.cboLabelSheet)
         frm.FillVersionCBO(frm.cboLabelVersion)
         frm.cboLabelSheet.SelectedItem = pstrSheet
+        Return frm
+    End Function
+
+    ''' <summary>The Single Label tab with an item number entered and left.</summary>
+    Private Shared Function SingleItem(ByVal pstrItem As String) As frmCALRODORLabels
+        Dim frm = Prepared(Letter2x2)
+        frm.TabControl1.SelectedTab = frm.TabPage2
+        Pump()
+        frm.txtItemNumber.Text = pstrItem
+        Handle(frm, "txtItemNumber_Validated")
         Return frm
     End Function
 
@@ -267,11 +283,7 @@ Public Class LabelTests
 
     <Fact>
     Public Sub TheUnitChosenReachesTheLabel()
-        Dim frm = Prepared(Letter2x2)
-        frm.TabControl1.SelectedTab = frm.TabPage2
-        Pump()
-        frm.txtItemNumber.Text = "123456"
-        Handle(frm, "txtItemNumber_Validated")
+        Dim frm = SingleItem("123456")
         Assert.True(frm.cboUnit.Visible)
         Assert.Equal({"0-Standard Selling Unit", "1-EA -012345678905"}, frm.cboUnit.Items.Cast(Of String).Select(Function(s) s.Trim))
 
@@ -283,6 +295,21 @@ Public Class LabelTests
         Dim pg = ReadPdf(objSettings.strLocalImportPath & "\DERetailLabels.pdf")(0)
         Assert.Equal(4, pg.Find("012345678905").Count)
         Assert.Empty(pg.Find("112345678902"))
+    End Sub
+
+    <Fact>
+    Public Sub ANewItemNumberGetsTheUpcOfTheUnitShownForIt()
+        Dim frm = SingleItem("123456")
+        frm.cboUnit.SelectedIndex = 1
+        ' the next number typed key by key, then Print takes the focus
+        For i As Integer = 1 To 6
+            frm.txtItemNumber.Text = "234567".Substring(0, i)
+        Next
+        Handle(frm, "txtItemNumber_Validated")
+
+        Handle(frm, "btnPrintSingle_Click")
+        Assert.Equal("0-Standard Selling Unit", frm.cboUnit.Text)
+        Assert.Equal(4, ReadPdf(objSettings.strLocalImportPath & "\DERetailLabels.pdf")(0).Find("023456789011").Count)
     End Sub
 
     <Fact>
