@@ -244,6 +244,8 @@ Public Class frmCALRODORPrintLabels
             ' An empty grid still produces one page of borders, header and footer.
             If intEnd < 1 Then intEnd = 1
 
+            ' Setting intItems starts a new document, so it comes before the document settings.
+            mobjPDF.intItems = intTotal
             mobjPDF.PrintDocmentInfo()
             mobjPDF.objSheet = mclsLabels.objSelectedLabel
             mobjPDF.SetPageSize(objLabels.objSelectedLabel.sngLabWidth, objLabels.objSelectedLabel.sngLabHeight)
@@ -254,8 +256,6 @@ Public Class frmCALRODORPrintLabels
                 mobjPDF.objDoc.Landscape = True
             End If
 
-            'set the number of labels
-            mobjPDF.intItems = intTotal
             For i As Integer = 1 To intEnd
 
                 ' The document already holds its first page, so only later pages are added here.

@@ -385,6 +385,23 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub OrderLabelsPdfKeepsItsTitleAndTheLabelsOrientation()
+        Directory.CreateDirectory(objSettings.strLabelSheetPath)
+        File.WriteAllText(objSettings.strLabelSheetPath & "\Wide.xml", "<root><Dialog>DOLabel</Dialog><PathFile/><Description>Wide</Description><PgHeight>11</PgHeight><PgWidth>8.5</PgWidth>" &
+            "<Rows>1</Rows><Cols>1</Cols><RowSpace>0</RowSpace><ColSpace>0</ColSpace><LabHeight>1</LabHeight><LabWidth>3</LabWidth><MarTop>0</MarTop><MarBottom>0</MarBottom>" &
+            "<MarLeft>0</MarLeft><MarRight>0</MarRight><PrintLabelMargin>false</PrintLabelMargin><PrintPageMargin>false</PrintPageMargin></root>")
+        Dim st = Start()
+        Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
+            Sub(f)
+                Line(f, "1234")
+                Run(Of frmCALRODORPrintLabels)(Sub() f.btnPrintLabels.PerformClick(), Sub(d) d.btnLabels.PerformClick())
+            End Sub)
+        Using objPdf = PdfSharpCore.Pdf.IO.PdfReader.Open(objSettings.strLocalImportPath & "\DEOrderLabels42.pdf", PdfSharpCore.Pdf.IO.PdfDocumentOpenMode.ReadOnly)
+            Assert.Equal({"Labels", "792 x 612"}, {objPdf.Info.Title, objPdf.Pages(0).Width.Point & " x " & objPdf.Pages(0).Height.Point})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HelpButtonsOpenTheirPdf()
         Directory.CreateDirectory(objSettings.strLocalSavePath)
         File.WriteAllText(objSettings.strLocalSavePath & "\X000100000030O00100005.ORD", Ord("000100", "I001234       005+ 0000000  "))
