@@ -1349,17 +1349,6 @@ Public Class frmCALRODORLabels
             Dim i1 As Integer
             Dim x As Integer
             Dim intPages As Integer
-            Dim strItem As String
-            Dim intPrintBC As Int16
-            Dim strPrice As String
-
-            '-- create the CALRODORPower label printing objects...
-            Dim objDEItem As New clsDEItem
-
-            strItem = ""
-            intPrintBC = 0
-            strPrice = ""
-
 
             mstrFilename = "DERetailLabels.pdf"
             mstrLocalFile = objSettings.strLocalImportPath & "\" & mstrFilename
@@ -1371,11 +1360,10 @@ Public Class frmCALRODORLabels
 
             x = objLabels.objSelectedLabel.intCols * objLabels.objSelectedLabel.intRows
 
-            ' Dividing two Integers with / gives a Double, which is rounded on assignment to
-            ' Integer. For example, 25 rows on a 10-label sheet gives 2.5 + 0.4 = 2.9, so 3 pages.
-            ' A sheet with 0 rows or 0 columns gives Infinity, the conversion throws, and the
-            ' function returns False.
-            intPages = i1 / x + 0.4
+            ' Pages needed is the row count divided by labels per sheet, rounded up: 25 rows on a
+            ' 10-label sheet gives 3 pages. A sheet with 0 rows or 0 columns gives Infinity, the
+            ' conversion throws, and the function returns False.
+            intPages = Math.Ceiling(i1 / x)
             If intPages < 1 Then
                 intPages = 1
             End If
@@ -1418,22 +1406,9 @@ Public Class frmCALRODORLabels
 
                 mobjPDF.objLabelData = mobjLabelData
 
-                ' Page i1 takes its item number and price from grid row i1 - 1. The grid must have
-                ' "ItemNum" and "Price" columns; otherwise the lookup throws and the function
-                ' returns False.
-                strItem = pdg.Rows(i1 - 1).Cells("ItemNum").Value
-                objDEItem = objSettings.objItems.FindViaCALRODORLogic(strItem, "None")
-
-                ' Every batch row prints the unit-2 barcode.
-                intPrintBC = 2
-                strPrice = pdg.Rows(i1 - 1).Cells("Price").Value
-
-                Dim dblPrice As Double
-                ' A price of "12.5" becomes "12.50", and a non-numeric price becomes "0.00".
-                dblPrice = Val(strPrice)
-                strPrice = dblPrice.ToString("N2")
-
-                mobjPDF.PrintLabelData(i1, objDEItem, intPrintBC, strPrice)
+                ' Page i1 fills its labels from the next rows of the grid's table (item number in
+                ' column 1, price in column 3). Every batch row prints the unit-2 barcode.
+                mobjPDF.PrintLabelData(i1, pdg.DataSource, 2)
 
                 ' These logo settings are outside any Try. A text box value that does not convert
                 ' to Single ends the whole batch with False, whereas the single-label path skips

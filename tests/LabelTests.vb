@@ -110,6 +110,15 @@ Public Class LabelTests
         Return frm
     End Function
 
+    ''' <summary>A 40 x 20 logo picture in the data folder.</summary>
+    Private Shared Function PutLogo() As String
+        Dim strLogo As String = gstrCALRODORPath & "/Logo.png"
+        Using bmp As New Bitmap(40, 20)
+            bmp.Save(strLogo, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Return strLogo
+    End Function
+
     Private Class PdfSheet
         Public Width, Height As Double
         Public Title As String
@@ -352,6 +361,15 @@ Public Class LabelTests
         File.WriteAllLines(pstrFolder & "\" & pstrName, pstrLines)
     End Sub
 
+    ''' <summary>Lists a batch of item 123456 priced 1.00, 2.00, ... and prints it; returns the PDF's pages.</summary>
+    Private Shared Function PrintBatch(ByVal frm As frmCALRODORLabels, ByVal pintLabels As Integer) As List(Of PdfSheet)
+        PutBatch(objSettings.strLabelAutoBatchesPath, "001234A1.LBL", Enumerable.Range(1, pintLabels).Select(Function(n) "I123456" & "".PadRight(10) & (n & ".00").PadLeft(8)).ToArray)
+        frm.TabControl1.SelectedTab = frm.TabPage1
+        Handle(frm, "loadBatches")
+        Handle(frm, "btnPrint_Click")
+        Return ReadPdf(objSettings.strLocalImportPath & "\DERetailLabels.pdf")
+    End Function
+
     <Fact>
     Public Sub BatchIsListedPrintedAndMovedToThePrintedBatches()
         Dim frm = Prepared(Printer2x1)
@@ -373,6 +391,26 @@ Public Class LabelTests
         Assert.True(File.Exists(objSettings.strLabelAutoBatchesSavePath & "\001234A1.LBL"))
         Assert.False(File.Exists(objSettings.strLabelAutoBatchesPath & "\001234A1.LBL"))
         Assert.Empty(frm.cboLabelBatches.Items)
+    End Sub
+
+    <Fact>
+    Public Sub BatchFillsEveryLabelOfTheSheet()
+        Dim colPrices = PrintBatch(Prepared(Letter2x2), 5).Select(Function(p) p.Texts.Where(Function(t) t.Item1.EndsWith(".00"))).ToList
+
+        Assert.Equal({"1.00 2.00 3.00 4.00", "5.00"}, colPrices.Select(Function(c) String.Join(" ", c.Select(Function(t) t.Item1))))
+        Assert.Equal(4, colPrices(0).Select(Function(t) Tuple.Create(t.Item2, t.Item3)).Distinct.Count)
+    End Sub
+
+    <Fact>
+    Public Sub EachBatchLabelCarriesTheLogo()
+        Dim frm = Prepared(Printer2x1)
+        frm.txtLogoFilename.Text = PutLogo()
+        frm.chkPrintLogo.Checked = True
+
+        Dim pages = PrintBatch(frm, 2)
+
+        ' the logo (2:1) scaled into the default 25 x 25 box, beside the 70 x 35 barcode
+        Assert.Equal({1, 1}, pages.Select(Function(p) p.Images.Where(Function(r) r(2) = 25).Count))
     End Sub
 
     <Fact>
@@ -411,10 +449,7 @@ Public Class LabelTests
     <Fact>
     Public Sub LogoSettingsAreKeptAndTheLogoIsPrintedOnTheLabels()
         Dim frm = Prepared(Letter2x2)
-        Dim strLogo As String = gstrCALRODORPath & "/Logo.png"
-        Using bmp As New Bitmap(40, 20)
-            bmp.Save(strLogo, Drawing.Imaging.ImageFormat.Png)
-        End Using
+        Dim strLogo As String = PutLogo()
         frm.TabControl1.SelectedTab = frm.TabPage4
         frm.txtLogoFilename.Text = strLogo
         Handle(frm, "txtLogoFilename_Validated")
