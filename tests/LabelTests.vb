@@ -65,13 +65,19 @@ Public Class LabelTests
         Return sb.Append("</root>").ToString
     End Function
 
-    ''' <summary>Item 123456 in ITEMS.DAT: units EA (UPC 012345678905) and CS (UPC 112345678902), standard selling unit 2.</summary>
+    ''' <summary>
+    ''' ITEMS.DAT: item 123456 with units EA (UPC 012345678905) and CS (UPC 112345678902), standard
+    ''' selling unit 2, and item 234567 with EA 023456789011 and CS 123456789018, standard unit 1.
+    ''' </summary>
     Private Shared Sub PutItems()
-        Dim strFields As String() = {"IB", "", "123456", "Shelf Bracket", "EA", "CS", "", "", "Y", "Y", "", "", "1", "12", "", "", "012345678905", "112345678902", "", "",
-                                     "12 PK", "", "", "", "", "", "", "A", "2"}
         Directory.CreateDirectory(objSettings.strLocalImportPath)
-        File.WriteAllText(objSettings.strItemPathFile, String.Concat(strFields.Select(Function(s, i) s.PadRight(CInt(strIDTColumnLength(i))))) & vbCrLf)
+        File.WriteAllText(objSettings.strItemPathFile, ItemLine("123456", "012345678905", "112345678902", "2") & vbCrLf & ItemLine("234567", "023456789011", "123456789018", "1") & vbCrLf)
     End Sub
+    Private Shared Function ItemLine(no$, upc1$, upc2$, std$) As String
+        Dim strFields As String() = {"IB", "", no, "Shelf Bracket", "EA", "CS", "", "", "Y", "Y", "", "", "1", "12", "", "", upc1, upc2, "", "",
+                                     "12 PK", "", "", "", "", "", "", "A", std}
+        Return String.Concat(strFields.Select(Function(s, i) s.PadRight(CInt(strIDTColumnLength(i)))))
+    End Function
 
     Private Const Letter2x2 As String = "RSLs2x2.xml"
     Private Const Printer2x1 As String = "RSLs2x1.xml"
@@ -92,6 +98,25 @@ Public Class LabelTests
         frm.FillVersionCBO(frm.cboLabelVersion)
         frm.cboLabelSheet.SelectedItem = pstrSheet
         Return frm
+    End Function
+
+    ''' <summary>The Single Label tab with an item number entered and left.</summary>
+    Private Shared Function SingleItem(ByVal pstrItem As String) As frmCALRODORLabels
+        Dim frm = Prepared(Letter2x2)
+        frm.TabControl1.SelectedTab = frm.TabPage2
+        Pump()
+        frm.txtItemNumber.Text = pstrItem
+        Handle(frm, "txtItemNumber_Validated")
+        Return frm
+    End Function
+
+    ''' <summary>A 40 x 20 logo picture in the data folder.</summary>
+    Private Shared Function PutLogo() As String
+        Dim strLogo As String = gstrCALRODORPath & "/Logo.png"
+        Using bmp As New Bitmap(40, 20)
+            bmp.Save(strLogo, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Return strLogo
     End Function
 
     Private Class PdfSheet
@@ -267,11 +292,7 @@ Public Class LabelTests
 
     <Fact>
     Public Sub TheUnitChosenReachesTheLabel()
-        Dim frm = Prepared(Letter2x2)
-        frm.TabControl1.SelectedTab = frm.TabPage2
-        Pump()
-        frm.txtItemNumber.Text = "123456"
-        Handle(frm, "txtItemNumber_Validated")
+        Dim frm = SingleItem("123456")
         Assert.True(frm.cboUnit.Visible)
         Assert.Equal({"0-Standard Selling Unit", "1-EA -012345678905"}, frm.cboUnit.Items.Cast(Of String).Select(Function(s) s.Trim))
 
@@ -283,6 +304,21 @@ Public Class LabelTests
         Dim pg = ReadPdf(objSettings.strLocalImportPath & "\DERetailLabels.pdf")(0)
         Assert.Equal(4, pg.Find("012345678905").Count)
         Assert.Empty(pg.Find("112345678902"))
+    End Sub
+
+    <Fact>
+    Public Sub ANewItemNumberGetsTheUpcOfTheUnitShownForIt()
+        Dim frm = SingleItem("123456")
+        frm.cboUnit.SelectedIndex = 1
+        ' the next number typed key by key, then Print takes the focus
+        For i As Integer = 1 To 6
+            frm.txtItemNumber.Text = "234567".Substring(0, i)
+        Next
+        Handle(frm, "txtItemNumber_Validated")
+
+        Handle(frm, "btnPrintSingle_Click")
+        Assert.Equal("0-Standard Selling Unit", frm.cboUnit.Text)
+        Assert.Equal(4, ReadPdf(objSettings.strLocalImportPath & "\DERetailLabels.pdf")(0).Find("023456789011").Count)
     End Sub
 
     <Fact>
@@ -325,6 +361,15 @@ Public Class LabelTests
         File.WriteAllLines(pstrFolder & "\" & pstrName, pstrLines)
     End Sub
 
+    ''' <summary>Lists a batch of item 123456 priced 1.00, 2.00, ... and prints it; returns the PDF's pages.</summary>
+    Private Shared Function PrintBatch(ByVal frm As frmCALRODORLabels, ByVal pintLabels As Integer) As List(Of PdfSheet)
+        PutBatch(objSettings.strLabelAutoBatchesPath, "001234A1.LBL", Enumerable.Range(1, pintLabels).Select(Function(n) "I123456" & "".PadRight(10) & (n & ".00").PadLeft(8)).ToArray)
+        frm.TabControl1.SelectedTab = frm.TabPage1
+        Handle(frm, "loadBatches")
+        Handle(frm, "btnPrint_Click")
+        Return ReadPdf(objSettings.strLocalImportPath & "\DERetailLabels.pdf")
+    End Function
+
     <Fact>
     Public Sub BatchIsListedPrintedAndMovedToThePrintedBatches()
         Dim frm = Prepared(Printer2x1)
@@ -346,6 +391,26 @@ Public Class LabelTests
         Assert.True(File.Exists(objSettings.strLabelAutoBatchesSavePath & "\001234A1.LBL"))
         Assert.False(File.Exists(objSettings.strLabelAutoBatchesPath & "\001234A1.LBL"))
         Assert.Empty(frm.cboLabelBatches.Items)
+    End Sub
+
+    <Fact>
+    Public Sub BatchFillsEveryLabelOfTheSheet()
+        Dim colPrices = PrintBatch(Prepared(Letter2x2), 5).Select(Function(p) p.Texts.Where(Function(t) t.Item1.EndsWith(".00"))).ToList
+
+        Assert.Equal({"1.00 2.00 3.00 4.00", "5.00"}, colPrices.Select(Function(c) String.Join(" ", c.Select(Function(t) t.Item1))))
+        Assert.Equal(4, colPrices(0).Select(Function(t) Tuple.Create(t.Item2, t.Item3)).Distinct.Count)
+    End Sub
+
+    <Fact>
+    Public Sub EachBatchLabelCarriesTheLogo()
+        Dim frm = Prepared(Printer2x1)
+        frm.txtLogoFilename.Text = PutLogo()
+        frm.chkPrintLogo.Checked = True
+
+        Dim pages = PrintBatch(frm, 2)
+
+        ' the logo (2:1) scaled into the default 25 x 25 box, beside the 70 x 35 barcode
+        Assert.Equal({1, 1}, pages.Select(Function(p) p.Images.Where(Function(r) r(2) = 25).Count))
     End Sub
 
     <Fact>
@@ -384,10 +449,7 @@ Public Class LabelTests
     <Fact>
     Public Sub LogoSettingsAreKeptAndTheLogoIsPrintedOnTheLabels()
         Dim frm = Prepared(Letter2x2)
-        Dim strLogo As String = gstrCALRODORPath & "/Logo.png"
-        Using bmp As New Bitmap(40, 20)
-            bmp.Save(strLogo, Drawing.Imaging.ImageFormat.Png)
-        End Using
+        Dim strLogo As String = PutLogo()
         frm.TabControl1.SelectedTab = frm.TabPage4
         frm.txtLogoFilename.Text = strLogo
         Handle(frm, "txtLogoFilename_Validated")
