@@ -247,6 +247,15 @@ Public Class frmDACmain
             lblMessage.Text = mstrError
         End Try
     End Sub
+    ''' <summary>
+    ''' Shows a screen in front of the others. Under Mono, Show does not raise a child that was
+    ''' shown and hidden before, so the screen is moved to the back and then to the front.
+    ''' </summary>
+    Private Sub ShowInFront(ByVal pfrm As Form)
+        pfrm.Show()
+        pfrm.SendToBack()
+        pfrm.BringToFront()
+    End Sub
     Private Sub QuickLinksToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuickLinksToolStripMenuItem.Click
         Try
             CloseAll()
@@ -278,7 +287,7 @@ Public Class frmDACmain
                 mfrmCALRODORSummary.mStatusBar = Me.StatusStrip1
             End If
             Me.Text = "" & gstrAppName & ""
-            mfrmCALRODORSummary.Show()
+            ShowInFront(mfrmCALRODORSummary)
             mfrmCALRODORSummary.Top = 0
             mfrmCALRODORSummary.Left = 0
             mintCurrentForm = 1
@@ -302,7 +311,7 @@ Public Class frmDACmain
                 mfrmCALRODORHostConnect.mStatusBar = Me.StatusStrip1
             End If
             Me.Text = "" & gstrAppName & " - Host Connection"
-            mfrmCALRODORHostConnect.Show()
+            ShowInFront(mfrmCALRODORHostConnect)
             mfrmCALRODORHostConnect.Top = 0
             mfrmCALRODORHostConnect.Left = 0
             ' The child is sized from the main window, e.g. an 800 x 600 window gives a 780 x 510
@@ -331,7 +340,7 @@ Public Class frmDACmain
                 mfrmCALRODORCollectDevice.mStatusBar = Me.StatusStrip1
             End If
             Me.Text = "" & gstrAppName & " - Collection Device"
-            mfrmCALRODORCollectDevice.Show()
+            ShowInFront(mfrmCALRODORCollectDevice)
             mfrmCALRODORCollectDevice.Top = 0
             mfrmCALRODORCollectDevice.Left = 0
             mfrmCALRODORCollectDevice.Width = mfrmCALRODORCollectDevice.MdiParent.Width - 20
@@ -358,7 +367,7 @@ Public Class frmDACmain
                 mfrmCALRODORModeSettings.mStatusBar = Me.StatusStrip1
             End If
             Me.Text = "" & gstrAppName & " - Mode Settings"
-            mfrmCALRODORModeSettings.Show()
+            ShowInFront(mfrmCALRODORModeSettings)
             mfrmCALRODORModeSettings.Top = 0
             mfrmCALRODORModeSettings.Left = 0
             mfrmCALRODORModeSettings.Width = mfrmCALRODORModeSettings.MdiParent.Width - 20
@@ -385,7 +394,7 @@ Public Class frmDACmain
                 mfrmCALRODORPassthrough.mStatusBar = Me.StatusStrip1
             End If
             Me.Text = "" & gstrAppName & " - Barcode Scanner (Pass-Through)"
-            mfrmCALRODORPassthrough.Show()
+            ShowInFront(mfrmCALRODORPassthrough)
             mfrmCALRODORPassthrough.Top = 0
             mfrmCALRODORPassthrough.Left = 0
             mfrmCALRODORPassthrough.Width = mfrmCALRODORPassthrough.MdiParent.Width - 20
@@ -421,7 +430,7 @@ Public Class frmDACmain
                 mfrmCALRODORViewHistory.mStatusBar = Me.StatusStrip1
             End If
             Me.Text = "" & gstrAppName & " - View Orders (History) "
-            mfrmCALRODORViewHistory.Show()
+            ShowInFront(mfrmCALRODORViewHistory)
             mfrmCALRODORViewHistory.Top = 0
             mfrmCALRODORViewHistory.Left = 0
             mfrmCALRODORViewHistory.Width = mfrmCALRODORViewHistory.MdiParent.Width - 20
@@ -448,7 +457,7 @@ Public Class frmDACmain
                 mfrmCALRODORLibrary.mStatusBar = Me.StatusStrip1
             End If
             Me.Text = "" & gstrAppName & " - Library"
-            mfrmCALRODORLibrary.Show()
+            ShowInFront(mfrmCALRODORLibrary)
             mfrmCALRODORLibrary.Top = 0
             mfrmCALRODORLibrary.Left = 0
             mfrmCALRODORLibrary.Width = mfrmCALRODORLibrary.MdiParent.Width - 20
@@ -514,7 +523,7 @@ Public Class frmDACmain
                 mfrmCALRODORLabels.mStatusBar = Me.StatusStrip1
             End If
             Me.Text = "" & gstrAppName & " - Labels"
-            mfrmCALRODORLabels.Show()
+            ShowInFront(mfrmCALRODORLabels)
             mfrmCALRODORLabels.Top = 0
             mfrmCALRODORLabels.Left = 0
             mfrmCALRODORLabels.Width = mfrmCALRODORLabels.MdiParent.Width - 20
