@@ -305,8 +305,9 @@ Public Class frmCALRODORSettings
                 Throw New Exception(Me.mstrError)
             End If
 
-            ' Opened from the main screen, which is still showing and closes after this dialog.
-            If Not mblnComingFromMain Then Me.LoadMain()
+            ' Opened from the main screen, which is still showing: OK tells it to load the new
+            ' settings.
+            If Not mblnComingFromMain Then Me.LoadMain() Else Me.DialogResult = Windows.Forms.DialogResult.OK
 
             Me.Close()
 

@@ -580,10 +580,15 @@ Public Class frmDACmain
         Try
             Dim frmCALRODORSettings As New frmCALRODORSettings
             frmCALRODORSettings.mblnComingFromMain = True
-            ' The settings dialog is modal; the main window closes afterwards whatever the dialog
-            ' returns.
-            frmCALRODORSettings.ShowDialog()
-            Me.Close()
+            ' The settings dialog is modal. After Save the Start screen is made anew, so that it
+            ' loads the new settings; closed without Save, the main window closes as well.
+            If frmCALRODORSettings.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                mfrmCALRODORSummary.Close()
+                mfrmCALRODORSummary = Nothing
+                ViewSummary()
+            Else
+                Me.Close()
+            End If
         Catch Exc As Exception
             mstrError = Exc.Message
             lblMessage.Text = mstrError

@@ -133,7 +133,7 @@ Public Class MainTests
     End Sub
 
     <Fact>
-    Public Sub InitialSettingsFromTheStartMenuSavesAndClosesTheMainWindow()
+    Public Sub InitialSettingsFromTheStartMenuSavesAndReturnsToTheMainWindowWithTheNewSettings()
         UseHost()
         objSettings.intUploadMethodIndex = 3
         Dim frmMain As frmDACmain = OpenMain()
@@ -143,11 +143,14 @@ Public Class MainTests
                                           End Sub)
         EnterpriseDT.Net.Ftp.FTPConnection.TestLicensed = True
         Try
+            Assert.True(Start.picCnnOffline.Visible)
             frmMain.InitialSettingsToolStripMenuItem.PerformClick()
         Finally
             EnterpriseDT.Net.Ftp.FTPConnection.TestLicensed = False
         End Try
-        Assert.False(frmMain.Visible)
+        Assert.True(frmMain.Visible)
+        ' The host INI turned the connection test at start on, and the Start screen has run it.
+        Assert.True(Start.picCnnOnline.Visible)
         AssertSaved()
     End Sub
 
