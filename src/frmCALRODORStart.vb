@@ -404,12 +404,12 @@ Public Class frmCALRODORStart
                         dgvRow = dgOrders.Rows(row)
 
                         If fi.Name.Substring(0, 1) = "X" Then
-                            ' The select cell holds the strings "true" and "false", not Booleans.
-                            ' The key, mouse and send handlers all compare against the string
-                            ' "true", so any change has to be made in all of them at once.
-                            dgvRow.Cells(enumGridColumns.inteColSelect).Value = "true"
+                            ' The select cell holds Booleans, which every check box column draws.
+                            ' The key, mouse and send handlers compare it with the string "true",
+                            ' which Visual Basic turns into the Boolean True for the comparison.
+                            dgvRow.Cells(enumGridColumns.inteColSelect).Value = True
                         Else
-                            dgvRow.Cells(enumGridColumns.inteColSelect).Value = "false"
+                            dgvRow.Cells(enumGridColumns.inteColSelect).Value = False
                         End If
                         ' Cust
                         dgvRow.Cells(enumGridColumns.inteColCustNo).Value = fi.Name.Substring(1, 6)
