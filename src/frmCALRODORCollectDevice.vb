@@ -319,21 +319,22 @@ Public Class frmCALRODORCollectDevice
                 clsCS1504 = New clsSymbol
 
                 strData = ""
-                ' strData is passed to each step and added to the list after it, so the list logs
-                ' one line per step: Load, OpenCom, ReadBarCode, CloseCom.
+                ' strData is passed to each step and its lines are added to the list after it, one
+                ' item a line, as a list item shows only its first line under Mono: Load, OpenCom,
+                ' ReadBarCode (one line per scan), CloseCom.
                 clsCS1504.Load(strData)
-                lbxCommMessages.Items.Add(strData)
+                lbxCommMessages.Items.AddRange(strData.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
                 'open the comport
                 clsCS1504.OpenCom(CInt(mlngCommPort), strData)
-                lbxCommMessages.Items.Add(strData)
+                lbxCommMessages.Items.AddRange(strData.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
                 'this method opens the comport and initializes it.
                 'if successfull then it reads each barcode individually from the device.
                 clsCS1504.ReadBarCode(strData)
-                lbxCommMessages.Items.Add(strData)
+                lbxCommMessages.Items.AddRange(strData.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
 
                 'this method closes the comport opened in the prev method.
                 clsCS1504.CloseCom(strData)
-                lbxCommMessages.Items.Add(strData)
+                lbxCommMessages.Items.AddRange(strData.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
 
                 Me.Cursor = Cursors.Arrow
             Catch ex As Exception

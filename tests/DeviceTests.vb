@@ -110,7 +110,8 @@ Public Class DeviceTests
         File.WriteAllLines(mstrDevice & "/COM4.txt", {"012345678905,UPC-A,2024-03-01 09:15:00", "Q5,Code 39,2024-03-01 09:15:07"})
         Dim frm = DeviceScreen(3, "4")
         frm.btnTest.PerformClick()
-        Dim strListed As String = Listed(frm.lbxCommMessages)
+        ' Mono's list box draws only the first line of an item.
+        Dim strListed As String = String.Join(vbLf, frm.lbxCommMessages.Items.Cast(Of String).Select(Function(s) s.Split({vbCr, vbLf}, StringSplitOptions.None)(0)))
         Assert.Contains("COM4 Opened", strListed)
         Assert.Contains("Reading 2 Barcodes.", strListed)
         Assert.Contains("UPC-A", strListed)
