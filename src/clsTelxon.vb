@@ -254,7 +254,10 @@ Public Class clsTelxon
             str = ""
             If mobjserialport.IsOpen = True Then
                 Do
-                    str = mobjserialport.ReadExisting
+                    ' Under Mono ReadExisting waits until data arrives, so the port is read only
+                    ' when it holds some; otherwise the caller's timer tries again.
+                    str = ""
+                    If mobjserialport.BytesToRead > 0 Then str = mobjserialport.ReadExisting
                     If str <> "" Then
                         ' The whole chunk that contains "#" is kept, including any text before the
                         ' marker. Chunks received before it are dropped.
