@@ -369,6 +369,7 @@ Partial Public Class frmCALRODOROrderEdit
                         Exit Sub
                     Else
                         txtQty.Text = "1"
+                        mblnChanged = True
                         Call ValidateItem()
                         Call ValidateQty()
                     End If

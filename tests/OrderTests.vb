@@ -289,6 +289,21 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub LinesAddedWithoutQuantityEntryAreSaved()
+        Dim st = Start()
+        objSettings.blnAllowLabels = True
+        objSettings.strLabelServer = "labels"
+        Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
+            Sub(f)
+                f.cboCustomer.SelectedIndex = 0
+                f.cboOrderType.SelectedItem = "Labels"
+                Line(f, "1234")
+                Line(f, "5678")
+            End Sub)
+        Assert.Contains("I005678", OrdText(Orders(objSettings.strLocalExportPath).Single))
+    End Sub
+
+    <Fact>
     Public Sub SaveErrorIsReportedWithTheOrdersOwnMessage()
         Dim st = Start()
         Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
