@@ -1204,12 +1204,10 @@ Public Class clsCALRODOROrder
                 strPrice = lngPrice.ToString()
             End If
 
-            ' With pintLen 5, only values of exactly five digits are kept. For example, 01250
-            ' reads as 1250, four digits, and is written as 00000 with a note in mstrError. Values
-            ' outside 1 to 99999 also become 00000.
+            ' Shorter values are padded with zeros, so 01250 reads as 1250 and is written as
+            ' 01250. Values outside 1 to 99999 become 00000.
             If strPrice.Length < pintLen Then
-                mstrError = "Invalid Price for item " & pstrItem & "(" & strPrice & "). Price not changed. "
-                strPrice = "00000"
+                strPrice = strPrice.PadLeft(pintLen, "0")
             ElseIf strPrice.Length = pintLen Then
                 strPrice = strPrice.Replace(" ", "0")
             Else

@@ -146,6 +146,16 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub PricesUnder100AreKeptWhenTheOrderIsSavedAgain()
+        Directory.CreateDirectory(objSettings.strLocalExportPath)
+        File.WriteAllText(objSettings.strLocalExportPath & "\X000100000040O00100005.ORD", Ord("000100", "I001234       005+ 0001250  "))
+        Dim st = Start()
+        Assert.True(WaitFor(Function() st.dgOrders.Rows.Count = 1))
+        Run(Of frmCALRODOROrderEdit)(Sub() st.btnEdit.PerformClick(), Sub(f) Line(f, "5678"))
+        Assert.Contains("I001234       005+ 0001250  ", OrdText(Orders(objSettings.strLocalExportPath).Single))
+    End Sub
+
+    <Fact>
     Public Sub CustomerComesFromTheModesListATypedNumberOrTheSearch()
         Dim st = Start()
         Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
