@@ -795,13 +795,12 @@ Public Class clsCALRODOROrder
                     Case "Pre-book", "P"
                         'New order type
                         'Adjusting the message to include ship date
-                        If mstrMessage.IndexOf("SHIP ") = 0 Then
+                        If mstrMessage.IndexOf("SHIP ") <> 0 Then
                             ' Pre-book puts SHIP plus the 6-character route at the front. That
                             ' takes 11 of the 23 message characters and leaves 12 for the original
                             ' text. This must run before the route block below, which replaces
-                            ' mstrRoute with PREBOK for this type.
-                            mstrMessage = "SHIP " & mstrRoute.PadRight(6) & mstrMessage
-                        Else
+                            ' mstrRoute with PREBOK for this type. A message saved before already
+                            ' starts with SHIP and is kept as it is.
                             mstrMessage = "SHIP " & mstrRoute.PadRight(6) & mstrMessage
                         End If
                 End Select

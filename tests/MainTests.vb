@@ -296,6 +296,16 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub SendKeepsThePreBookShipDateInTheMessage()
+        Salesman()
+        Directory.CreateDirectory(objSettings.strLocalExportPath)
+        File.WriteAllText(objSettings.strLocalExportPath & "\X001234000001P00100005.ORD", OrderLines("123456").Replace("TEST".PadRight(23) & "121526      ", "SHIP 123126HI".PadRight(23) & "121526PREBOK"))
+        OpenMain()
+        Start.btnExport.PerformClick()
+        Assert.Contains("SHIP 123126HI          121526PREBOK", File.ReadAllText(Host("IN/S000042A.100")))
+    End Sub
+
+    <Fact>
     Public Sub VerifyConnectionShowsTheOnlineOrOfflinePicture()
         UseHost()
         objSettings.intUploadMethodIndex = 3
