@@ -518,10 +518,8 @@ Partial Public Class frmCALRODOROrderEdit
             ' The item unit is preselected from the order-level unit choice made in
             ' cboOrderType_SelectedIndexChanged.
             If cboUnit.SelectedItem = "Unit 1" Then
-                ' Index 1 is whichever unit was added second. It is unit 1 only when unit 1
-                ' qualified, which is always so for credits. If the list holds a single entry,
-                ' setting index 1 throws and the Catch reports it.
-                cboItemUnit.SelectedIndex = 1
+                ' Unit 1's entry, or the standard entry where unit 1 is not listed beside it.
+                cboItemUnit.SelectedIndex = Math.Max(cboItemUnit.Items.IndexOf("1-" & pobjItem.strUM1), 0)
             Else
                 cboItemUnit.SelectedIndex = 0
             End If

@@ -278,6 +278,19 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub RetailInventoryUnit1IsTheStandardEntryWhereUnit1IsTheStandardUnit()
+        Dim st = Start()
+        objSettings.blnAllowRetailInv = True
+        Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
+            Sub(f)
+                f.cboCustomer.SelectedIndex = 0
+                f.cboOrderType.SelectedItem = "Retail Inventory"
+                Line(f, "1234")
+                Assert.Equal("001234/0x1", Lines(f.dgLines))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExitAsksBeforeDroppingChangesAndDeleteRemovesTheOrder()
         Dim st = Start()
         Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
