@@ -795,13 +795,12 @@ Public Class clsCALRODOROrder
                     Case "Pre-book", "P"
                         'New order type
                         'Adjusting the message to include ship date
-                        If mstrMessage.IndexOf("SHIP ") = 0 Then
+                        If mstrMessage.IndexOf("SHIP ") <> 0 Then
                             ' Pre-book puts SHIP plus the 6-character route at the front. That
                             ' takes 11 of the 23 message characters and leaves 12 for the original
                             ' text. This must run before the route block below, which replaces
-                            ' mstrRoute with PREBOK for this type.
-                            mstrMessage = "SHIP " & mstrRoute.PadRight(6) & mstrMessage
-                        Else
+                            ' mstrRoute with PREBOK for this type. A message saved before already
+                            ' starts with SHIP and is kept as it is.
                             mstrMessage = "SHIP " & mstrRoute.PadRight(6) & mstrMessage
                         End If
                 End Select
@@ -1204,12 +1203,10 @@ Public Class clsCALRODOROrder
                 strPrice = lngPrice.ToString()
             End If
 
-            ' With pintLen 5, only values of exactly five digits are kept. For example, 01250
-            ' reads as 1250, four digits, and is written as 00000 with a note in mstrError. Values
-            ' outside 1 to 99999 also become 00000.
+            ' Shorter values are padded with zeros, so 01250 reads as 1250 and is written as
+            ' 01250. Values outside 1 to 99999 become 00000.
             If strPrice.Length < pintLen Then
-                mstrError = "Invalid Price for item " & pstrItem & "(" & strPrice & "). Price not changed. "
-                strPrice = "00000"
+                strPrice = strPrice.PadLeft(pintLen, "0")
             ElseIf strPrice.Length = pintLen Then
                 strPrice = strPrice.Replace(" ", "0")
             Else

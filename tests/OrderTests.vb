@@ -146,6 +146,16 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub PricesUnder100AreKeptWhenTheOrderIsSavedAgain()
+        Directory.CreateDirectory(objSettings.strLocalExportPath)
+        File.WriteAllText(objSettings.strLocalExportPath & "\X000100000040O00100005.ORD", Ord("000100", "I001234       005+ 0001250  "))
+        Dim st = Start()
+        Assert.True(WaitFor(Function() st.dgOrders.Rows.Count = 1))
+        Run(Of frmCALRODOROrderEdit)(Sub() st.btnEdit.PerformClick(), Sub(f) Line(f, "5678"))
+        Assert.Contains("I001234       005+ 0001250  ", OrdText(Orders(objSettings.strLocalExportPath).Single))
+    End Sub
+
+    <Fact>
     Public Sub CustomerComesFromTheModesListATypedNumberOrTheSearch()
         Dim st = Start()
         Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
@@ -268,6 +278,19 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub RetailInventoryUnit1IsTheStandardEntryWhereUnit1IsTheStandardUnit()
+        Dim st = Start()
+        objSettings.blnAllowRetailInv = True
+        Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
+            Sub(f)
+                f.cboCustomer.SelectedIndex = 0
+                f.cboOrderType.SelectedItem = "Retail Inventory"
+                Line(f, "1234")
+                Assert.Equal("001234/0x1", Lines(f.dgLines))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExitAsksBeforeDroppingChangesAndDeleteRemovesTheOrder()
         Dim st = Start()
         Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
@@ -286,6 +309,21 @@ Public Class OrderTests
                 Assert.False(f.Visible)
             End Sub)
         Assert.Empty(Orders(objSettings.strLocalExportPath))
+    End Sub
+
+    <Fact>
+    Public Sub LinesAddedWithoutQuantityEntryAreSaved()
+        Dim st = Start()
+        objSettings.blnAllowLabels = True
+        objSettings.strLabelServer = "labels"
+        Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
+            Sub(f)
+                f.cboCustomer.SelectedIndex = 0
+                f.cboOrderType.SelectedItem = "Labels"
+                Line(f, "1234")
+                Line(f, "5678")
+            End Sub)
+        Assert.Contains("I005678", OrdText(Orders(objSettings.strLocalExportPath).Single))
     End Sub
 
     <Fact>
