@@ -298,6 +298,11 @@ Public Class frmCALRODORCollectDevice
 
 #Region "CS1504"
 
+    ''' <summary>Adds each line of a step's text as its own list item: under Mono a list item shows only its first line.</summary>
+    Private Sub ListLines(ByVal pstrText As String)
+        lbxCommMessages.Items.AddRange(pstrText.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
+    End Sub
+
     ''' <summary>
     ''' The inner catch reports to the status bar. The outer one only runs if that handler itself
     ''' throws, for example when mStatusBar fails, and then writes to the list box instead.
@@ -319,22 +324,21 @@ Public Class frmCALRODORCollectDevice
                 clsCS1504 = New clsSymbol
 
                 strData = ""
-                ' strData is passed to each step and its lines are added to the list after it, one
-                ' item a line, as a list item shows only its first line under Mono: Load, OpenCom,
+                ' strData is passed to each step and its lines are listed after it: Load, OpenCom,
                 ' ReadBarCode (one line per scan), CloseCom.
                 clsCS1504.Load(strData)
-                lbxCommMessages.Items.AddRange(strData.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
+                ListLines(strData)
                 'open the comport
                 clsCS1504.OpenCom(CInt(mlngCommPort), strData)
-                lbxCommMessages.Items.AddRange(strData.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
+                ListLines(strData)
                 'this method opens the comport and initializes it.
                 'if successfull then it reads each barcode individually from the device.
                 clsCS1504.ReadBarCode(strData)
-                lbxCommMessages.Items.AddRange(strData.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
+                ListLines(strData)
 
                 'this method closes the comport opened in the prev method.
                 clsCS1504.CloseCom(strData)
-                lbxCommMessages.Items.AddRange(strData.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
+                ListLines(strData)
 
                 Me.Cursor = Cursors.Arrow
             Catch ex As Exception
