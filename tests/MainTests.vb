@@ -49,10 +49,11 @@ Public Class MainTests
 
     ''' <summary>Each row as drawn: whether its check box shows a check mark, and its order number.</summary>
     Private Shared Function Rows(ByVal pgrid As DataGridView) As String
-        Dim bmp As New Drawing.Bitmap(pgrid.Width, pgrid.Height)
-        pgrid.DrawToBitmap(bmp, New Drawing.Rectangle(Drawing.Point.Empty, pgrid.Size))
-        Dim rects = pgrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) pgrid.GetCellDisplayRectangle(0, r.Index, False))
-        Return String.Join(",", rects.Select(Function(c, i) (bmp.GetPixel(c.X + c.Width \ 2, c.Y + c.Height \ 2).GetBrightness() < 0.5).ToString.ToLower & ":" & pgrid.Rows(i).Cells(2).Value))
+        Using bmp As New Drawing.Bitmap(pgrid.Width, pgrid.Height)
+            pgrid.DrawToBitmap(bmp, New Drawing.Rectangle(Drawing.Point.Empty, pgrid.Size))
+            Dim rects = pgrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) pgrid.GetCellDisplayRectangle(0, r.Index, False))
+            Return String.Join(",", rects.Select(Function(c, i) (bmp.GetPixel(c.X + c.Width \ 2, c.Y + c.Height \ 2).GetBrightness() < 0.5).ToString.ToLower & ":" & pgrid.Rows(i).Cells(2).Value))
+        End Using
     End Function
 
     Private Shared Sub Raise(ByVal pctl As Control, ByVal pstrOn As String, ByVal pargs As EventArgs)
