@@ -406,9 +406,9 @@ Public Class frmCALRODORViewHistory
             ' stored by the right-click in dgOrders_MouseUp.
             Dim LocalFileName As String = mstrSelOrderFilename
 
-            ' String.Replace swaps every occurrence of the six-digit sequence text in the
-            ' filename, not only positions 7-12. The first character is then forced to "H".
-            ExportFileName = mstrSelOrderFilename.Replace(mstrSelOrderNo, OrderNumber)
+            ' Only the order number's place (positions 7-12, after the status and the customer)
+            ' takes the new number. The first character is then forced to "H".
+            ExportFileName = mstrSelOrderFilename.Remove(7, 6).Insert(7, OrderNumber)
             ExportFileName = "H" & ExportFileName.Substring(1, ExportFileName.Length - 1)
             Dim LocalFileNamePath As String = objSettings.strLocalSavePath & "\" & LocalFileName
             ExportFileNamePath = objSettings.strLocalExportPath & "\" & ExportFileName
@@ -552,9 +552,9 @@ Public Class frmCALRODORViewHistory
             Dim ExportFileNamePath As String
             Dim LocalFileName As String = mstrSelOrderFilename
 
-            ' Same naming rule as the context-menu copy: the selected sequence is replaced by the
+            ' Same naming rule as the context-menu copy: the order number's place takes the
             ' next order number and the first character becomes "H".
-            ExportFileName = mstrSelOrderFilename.Replace(mstrSelOrderNo, OrderNumber)
+            ExportFileName = mstrSelOrderFilename.Remove(7, 6).Insert(7, OrderNumber)
             ExportFileName = "H" & ExportFileName.Substring(1, ExportFileName.Length - 1)
             Dim LocalFileNamePath As String = objSettings.strLocalSavePath & "\" & LocalFileName
             ExportFileNamePath = objSettings.strLocalExportPath & "\" & ExportFileName

@@ -494,4 +494,22 @@ Public Class OrderTests
         h.btnDeleteAll.PerformClick()
         Assert.Empty(Orders(objSettings.strLocalSavePath))
     End Sub
+
+    <Fact>
+    Public Sub HistoryCopiesTakeTheNextNumberOnlyInTheOrderNumbersPlace()
+        Directory.CreateDirectory(objSettings.strLocalSavePath)
+        File.WriteAllText(objSettings.strLocalSavePath & "\S000044000044O00100002.ORD", Ord("000044", "I001234       005+ 0000000  "))
+        Dim fm = Global.VelveRo.My.MyProject.Forms.frmDACmain
+        Start()
+        fm.ViewHistoryToolStripMenuItem.PerformClick()
+        Dim h = OpenForm(Of frmCALRODORViewHistory)()
+        h.btnCopy.PerformClick()
+        Assert.Equal({"H000044000042O00100002.ORD"}, Orders(objSettings.strLocalExportPath))
+        ' The row's menu: a click on the row, then Copy.
+        fm.ViewHistoryToolStripMenuItem.PerformClick()
+        Dim rct = h.dgOrders.GetCellDisplayRectangle(1, 0, False)
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(h.dgOrders, {New MouseEventArgs(MouseButtons.Left, 1, rct.X + 2, rct.Y + 2, 0)})
+        h.CopyToolStripMenuItem.PerformClick()
+        Assert.Equal({"H000044000042O00100002.ORD", "H000044000043O00100002.ORD"}, Orders(objSettings.strLocalExportPath))
+    End Sub
 End Class
