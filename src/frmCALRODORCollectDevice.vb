@@ -368,17 +368,17 @@ Public Class frmCALRODORCollectDevice
 
             strData = ""
             clsCS1504.Load(strData)
-            lbxCommMessages.Items.Add(strData)
+            ListLines(strData)
             'open the commport
             clsCS1504.OpenCom(CInt(mlngCommPort), strData)
-            lbxCommMessages.Items.Add(strData)
+            ListLines(strData)
             'this method opens the comport and initializes it.
             'if successfull then it clears the barcode memory buffer in the device
             clsCS1504.ClearBarcodes(strData)
-            lbxCommMessages.Items.Add(strData)
+            ListLines(strData)
             'this method closes the comport opened in the prev method.
             clsCS1504.CloseCom(strData)
-            lbxCommMessages.Items.Add(strData)
+            ListLines(strData)
 
             Me.Cursor = Cursors.Arrow
         Catch ex As Exception

@@ -43,6 +43,11 @@ Public Class DeviceTests
         Return String.Join(vbLf, plbx.Items.Cast(Of Object).Select(Function(o) CStr(o)))
     End Function
 
+    ''' <summary>The list as Mono draws it: only the first line of each item.</summary>
+    Private Shared Function Drawn(ByVal plbx As ListBox) As String
+        Return String.Join(vbLf, plbx.Items.Cast(Of String).Select(Function(s) s.Split({vbCr, vbLf}, StringSplitOptions.None)(0)))
+    End Function
+
     ''' <summary>
     ''' Customer 001234 with items 123456 and 200001, whose UPCs are in SCANS.DAT without check
     ''' digit (01234567890, scanned as 012345678905; 02345600007, scanned zero-suppressed as
@@ -110,8 +115,7 @@ Public Class DeviceTests
         File.WriteAllLines(mstrDevice & "/COM4.txt", {"012345678905,UPC-A,2024-03-01 09:15:00", "Q5,Code 39,2024-03-01 09:15:07"})
         Dim frm = DeviceScreen(3, "4")
         frm.btnTest.PerformClick()
-        ' Mono's list box draws only the first line of an item.
-        Dim strListed As String = String.Join(vbLf, frm.lbxCommMessages.Items.Cast(Of String).Select(Function(s) s.Split({vbCr, vbLf}, StringSplitOptions.None)(0)))
+        Dim strListed As String = Drawn(frm.lbxCommMessages)
         Assert.Contains("COM4 Opened", strListed)
         Assert.Contains("Reading 2 Barcodes.", strListed)
         Assert.Contains("UPC-A", strListed)
@@ -119,7 +123,7 @@ Public Class DeviceTests
         Assert.Contains(" Q5 03/01/2024 09:15:07", strListed)
 
         frm.btnClear.PerformClick()
-        Assert.Contains("Barcodes on cs1504 cleared.", Listed(frm.lbxCommMessages))
+        Assert.Contains("Barcodes on cs1504 cleared.", Drawn(frm.lbxCommMessages))
         Assert.Equal("", File.ReadAllText(mstrDevice & "/COM4.txt"))
     End Sub
 
