@@ -286,6 +286,7 @@ Public Class frmCALRODORCustSearch
             ' Column 2 is CustNo, so rows end up in descending customer-number order rather than
             ' filtered order. The hidden Index column still holds each row's fill position.
             dgCustomers.Sort(dgCustomers.Columns(2), System.ComponentModel.ListSortDirection.Descending)
+            dgCustomers.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
 
             Return True
 

@@ -439,6 +439,7 @@ Public Class frmCALRODORStart
                 ' order. Every handler reads the row's own cells (column 2 for the number, 7 for
                 ' the file name) rather than a position.
                 dgOrders.Sort(dgOrders.Columns(2), ComponentModel.ListSortDirection.Descending)
+                dgOrders.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
                 SelectOrder()
             End If
 

@@ -131,6 +131,7 @@ Public Class frmCALRODORViewHistory
 
             'Sort the list by order number descending
             dgOrders.Sort(dgOrders.Columns(enumGridColumns.inteColOrderNo), System.ComponentModel.ListSortDirection.Descending)
+            dgOrders.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
 
             'Select order
             SelectOrder()

@@ -101,6 +101,12 @@ Public Module Harness
         Return If(File.Exists(strLog), File.ReadAllLines(strLog), New String() {})
     End Function
 
+    ''' <summary>Whether the column is as wide as the widest of its values drawn in its cells' font.</summary>
+    Public Function ShowsInFull(ByVal pgrid As DataGridView, ByVal pstrColumn As String) As Boolean
+        Dim col As DataGridViewColumn = pgrid.Columns(pstrColumn)
+        Return pgrid.Rows.Cast(Of DataGridViewRow).All(Function(r) col.Width >= TextRenderer.MeasureText(CStr(r.Cells(col.Index).Value), r.Cells(col.Index).InheritedStyle.Font).Width)
+    End Function
+
     ''' <summary>An open form of type T, or Nothing.</summary>
     Public Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().FirstOrDefault()

@@ -190,6 +190,7 @@ Public Class MainTests
         Dim grid As DataGridView = Start.dgOrders
         Assert.Equal("true:000002,false:000001", Rows(grid))
         Assert.Equal({"001234", "C", "002", "00012", "X001234000002C00200012.ORD"}, {1, 4, 5, 6, 7}.Select(Function(c) CStr(grid.Rows(0).Cells(c).Value)))
+        Assert.True(ShowsInFull(grid, "Filename"))
 
         ClickCell(grid, 0, 1)
         Assert.Equal("X001234000001O00100005.ORD,X001234000002C00200012.ORD", Orders())

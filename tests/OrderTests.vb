@@ -172,6 +172,7 @@ Public Class OrderTests
                         s.txtCustName.Text = "gam"
                         s.btnFind.PerformClick()
                         Assert.Equal(1, s.dgCustomers.Rows.Count)
+                        Assert.True(ShowsInFull(s.dgCustomers, "City"))
                         Mouse(s.dgCustomers, 0, 2, "OnMouseDoubleClick")
                     End Sub)
                 Assert.Equal({"000300", "1 MAIN ST"}, {f.txtCustNo.Text, f.lblAddr1.Text.Trim})
@@ -488,6 +489,7 @@ Public Class OrderTests
         Assert.Equal({"H000100000042O00100005.ORD"}, Orders(objSettings.strLocalExportPath))
         Assert.Equal(42, objSettings.intLastOrderNumber)
         fm.ViewHistoryToolStripMenuItem.PerformClick()
+        Assert.True(ShowsInFull(h.dgOrders, "Filename"))
         h.btnDelete.PerformClick()
         Assert.Equal({"X000200000031O00200007.ORD"}, Orders(objSettings.strLocalSavePath))
         Answer = DialogResult.OK
