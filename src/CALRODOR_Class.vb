@@ -107,8 +107,7 @@ Public Class clsCALRODORCustomers
                         Continue While
                     End If
                 Catch ex As Exception
-                    ' Here a line too short to hold the topic is skipped and reading goes on,
-                    ' unlike the other loaders, which stop at such a line.
+                    ' A line too short to hold the topic is skipped and reading goes on.
                     Continue While
                 End Try
 
@@ -119,49 +118,49 @@ Public Class clsCALRODORCustomers
                     strField = strLine.Substring(intStartScanPosition, obj.mintCustNumberLength)
                     obj.mstrCustNumber = strField.PadLeft(obj.mintCustNumberLength)
                 Catch ex As Exception
-                    obj.mstrCustNumber = strField.PadLeft(obj.mintCustNumberLength)
+                    obj.mstrCustNumber = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCustNumberLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCustNumberLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintCustomerLength)
                     obj.mstrCustomer = strField.PadLeft(obj.mintCustomerLength)
                 Catch ex As Exception
-                    obj.mstrCustomer = strField.PadLeft(obj.mintCustomerLength)
+                    obj.mstrCustomer = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCustomerLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCustomerLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintAddress1Length)
                     obj.mstrAddress1 = strField.PadLeft(obj.mintAddress1Length)
                 Catch ex As Exception
-                    obj.mstrAddress1 = strField.PadLeft(obj.mintAddress1Length)
+                    obj.mstrAddress1 = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintAddress1Length)
                 End Try
                 Try
                     intStartScanPosition += obj.mintAddress1Length
                     strField = strLine.Substring(intStartScanPosition, obj.mintCityLength)
                     obj.mstrCity = strField.PadLeft(obj.mintCityLength)
                 Catch ex As Exception
-                    obj.mstrCity = strField.PadLeft(obj.mintCityLength)
+                    obj.mstrCity = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCityLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCityLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintStateLength)
                     obj.mstrState = strField.PadLeft(obj.mintStateLength)
                 Catch ex As Exception
-                    obj.mstrState = strField.PadLeft(obj.mintStateLength)
+                    obj.mstrState = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintStateLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintStateLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintBranchCodeLength)
                     obj.mstrBranchCode = strField.PadLeft(obj.mintBranchCodeLength)
                 Catch ex As Exception
-                    obj.mstrBranchCode = strField.PadLeft(obj.mintBranchCodeLength)
+                    obj.mstrBranchCode = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintBranchCodeLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintBranchCodeLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintSlsmnNoLength)
                     obj.mstrSlsmnNo = strField.PadLeft(obj.mintSlsmnNoLength)
                 Catch ex As Exception
-                    obj.mstrSlsmnNo = strField.PadLeft(obj.mintSlsmnNoLength)
+                    obj.mstrSlsmnNo = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintSlsmnNoLength)
                 End Try
 
                 ' Exact comparison with the six-character field as read, so the caller must pass
@@ -210,9 +209,8 @@ Public Class clsCALRODORCustomers
                     End If
                 Catch ex As Exception
                     ' A line shorter than two characters, such as a blank line, makes Substring
-                    ' throw and ends the whole read here. Lines after it are never loaded, and the
-                    ' method still closes the file and returns True.
-                    Exit While
+                    ' throw and is skipped; reading goes on with the next line.
+                    Continue While
                 End Try
 
                 Try
@@ -220,49 +218,49 @@ Public Class clsCALRODORCustomers
                     strField = strLine.Substring(intStartScanPosition, obj.mintCustNumberLength)
                     obj.mstrCustNumber = strField.PadLeft(obj.mintCustNumberLength)
                 Catch ex As Exception
-                    obj.mstrCustNumber = strField.PadLeft(obj.mintCustNumberLength)
+                    obj.mstrCustNumber = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCustNumberLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCustNumberLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintCustomerLength)
                     obj.mstrCustomer = strField.PadLeft(obj.mintCustomerLength)
                 Catch ex As Exception
-                    obj.mstrCustomer = strField.PadLeft(obj.mintCustomerLength)
+                    obj.mstrCustomer = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCustomerLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCustomerLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintAddress1Length)
                     obj.mstrAddress1 = strField.PadLeft(obj.mintAddress1Length)
                 Catch ex As Exception
-                    obj.mstrAddress1 = strField.PadLeft(obj.mintAddress1Length)
+                    obj.mstrAddress1 = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintAddress1Length)
                 End Try
                 Try
                     intStartScanPosition += obj.mintAddress1Length
                     strField = strLine.Substring(intStartScanPosition, obj.mintCityLength)
                     obj.mstrCity = strField.PadLeft(obj.mintCityLength)
                 Catch ex As Exception
-                    obj.mstrCity = strField.PadLeft(obj.mintCityLength)
+                    obj.mstrCity = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCityLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCityLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintStateLength)
                     obj.mstrState = strField.PadLeft(obj.mintStateLength)
                 Catch ex As Exception
-                    obj.mstrState = strField.PadLeft(obj.mintStateLength)
+                    obj.mstrState = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintStateLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintStateLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintBranchCodeLength)
                     obj.mstrBranchCode = strField.PadLeft(obj.mintBranchCodeLength)
                 Catch ex As Exception
-                    obj.mstrBranchCode = strField.PadLeft(obj.mintBranchCodeLength)
+                    obj.mstrBranchCode = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintBranchCodeLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintBranchCodeLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintSlsmnNoLength)
                     obj.mstrSlsmnNo = strField.PadLeft(obj.mintSlsmnNoLength)
                 Catch ex As Exception
-                    obj.mstrSlsmnNo = strField.PadLeft(obj.mintSlsmnNoLength)
+                    obj.mstrSlsmnNo = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintSlsmnNoLength)
                 End Try
 
                 ' The salesperson number is padded with trailing spaces to six characters, e.g. 12
@@ -310,7 +308,7 @@ Public Class clsCALRODORCustomers
                         Continue While
                     End If
                 Catch ex As Exception
-                    Exit While
+                    Continue While
                 End Try
 
                 Try
@@ -318,49 +316,49 @@ Public Class clsCALRODORCustomers
                     strField = strLine.Substring(intStartScanPosition, obj.mintCustNumberLength)
                     obj.mstrCustNumber = strField.PadLeft(obj.mintCustNumberLength)
                 Catch ex As Exception
-                    obj.mstrCustNumber = strField.PadLeft(obj.mintCustNumberLength)
+                    obj.mstrCustNumber = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCustNumberLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCustNumberLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintCustomerLength)
                     obj.mstrCustomer = strField.PadLeft(obj.mintCustomerLength)
                 Catch ex As Exception
-                    obj.mstrCustomer = strField.PadLeft(obj.mintCustomerLength)
+                    obj.mstrCustomer = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCustomerLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCustomerLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintAddress1Length)
                     obj.mstrAddress1 = strField.PadLeft(obj.mintAddress1Length)
                 Catch ex As Exception
-                    obj.mstrAddress1 = strField.PadLeft(obj.mintAddress1Length)
+                    obj.mstrAddress1 = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintAddress1Length)
                 End Try
                 Try
                     intStartScanPosition += obj.mintAddress1Length
                     strField = strLine.Substring(intStartScanPosition, obj.mintCityLength)
                     obj.mstrCity = strField.PadLeft(obj.mintCityLength)
                 Catch ex As Exception
-                    obj.mstrCity = strField.PadLeft(obj.mintCityLength)
+                    obj.mstrCity = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCityLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCityLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintStateLength)
                     obj.mstrState = strField.PadLeft(obj.mintStateLength)
                 Catch ex As Exception
-                    obj.mstrState = strField.PadLeft(obj.mintStateLength)
+                    obj.mstrState = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintStateLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintStateLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintBranchCodeLength)
                     obj.mstrBranchCode = strField.PadLeft(obj.mintBranchCodeLength)
                 Catch ex As Exception
-                    obj.mstrBranchCode = strField.PadLeft(obj.mintBranchCodeLength)
+                    obj.mstrBranchCode = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintBranchCodeLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintBranchCodeLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintSlsmnNoLength)
                     obj.mstrSlsmnNo = strField.PadLeft(obj.mintSlsmnNoLength)
                 Catch ex As Exception
-                    obj.mstrSlsmnNo = strField.PadLeft(obj.mintSlsmnNoLength)
+                    obj.mstrSlsmnNo = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintSlsmnNoLength)
                 End Try
 
                 Dim intCorpCust As Integer
@@ -410,7 +408,7 @@ Public Class clsCALRODORCustomers
                         Continue While
                     End If
                 Catch ex As Exception
-                    Exit While
+                    Continue While
                 End Try
 
                 Try
@@ -418,49 +416,50 @@ Public Class clsCALRODORCustomers
                     strField = strLine.Substring(intStartScanPosition, obj.mintCustNumberLength)
                     obj.mstrCustNumber = strField.PadLeft(obj.mintCustNumberLength)
                 Catch ex As Exception
-                    obj.mstrCustNumber = strField.PadLeft(obj.mintCustNumberLength)
+                    obj.mstrCustNumber = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCustNumberLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCustNumberLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintCustomerLength)
                     obj.mstrCustomer = strField.PadLeft(obj.mintCustomerLength)
                 Catch ex As Exception
-                    obj.mstrCustomer = strField.PadLeft(obj.mintCustomerLength)
+                    obj.mstrCustomer = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCustomerLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCustomerLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintAddress1Length)
                     obj.mstrAddress1 = strField.PadLeft(obj.mintAddress1Length)
                 Catch ex As Exception
-                    obj.mstrAddress1 = strField.PadLeft(obj.mintAddress1Length)
+                    obj.mstrAddress1 = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintAddress1Length)
                 End Try
                 Try
                     intStartScanPosition += obj.mintAddress1Length
                     strField = strLine.Substring(intStartScanPosition, obj.mintCityLength)
                     obj.mstrCity = strField.PadLeft(obj.mintCityLength)
                 Catch ex As Exception
-                    obj.mstrCity = strField.PadLeft(obj.mintCityLength)
+                    obj.mstrCity = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintCityLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintCityLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintStateLength)
                     obj.mstrState = strField.PadLeft(obj.mintStateLength)
                 Catch ex As Exception
-                    obj.mstrState = strField.PadLeft(obj.mintStateLength)
+                    obj.mstrState = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintStateLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintStateLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintBranchCodeLength)
                     obj.mstrBranchCode = strField.PadLeft(obj.mintBranchCodeLength)
                 Catch ex As Exception
-                    obj.mstrBranchCode = strField.PadLeft(obj.mintBranchCodeLength)
+                    obj.mstrBranchCode = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintBranchCodeLength)
                 End Try
                 Try
                     intStartScanPosition += obj.mintBranchCodeLength
                     strField = strLine.Substring(intStartScanPosition, obj.mintSlsmnNoLength)
                     obj.mstrSlsmnNo = strField.PadLeft(obj.mintSlsmnNoLength)
                 Catch ex As Exception
-                    obj.mstrSlsmnNo = strField.PadLeft(obj.mintSlsmnNoLength)
+                    strField = Mid(strLine, intStartScanPosition + 1)
+                    obj.mstrSlsmnNo = strField.PadRight(obj.mintSlsmnNoLength)
                 End Try
 
                 Me.Add(obj)

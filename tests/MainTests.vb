@@ -379,7 +379,7 @@ Public Class MainTests
         Assert.Empty(Messages)
         Assert.Equal({"2", "1", "3"}, {Start.lblItemCnt.Text, Start.lblCustCnt.Text, Start.lblScanCnt.Text})
         Assert.Equal(File.GetLastWriteTime(objSettings.strCustomerPathFile).ToString, Start.lblCustDate.Text)
-        Assert.StartsWith("CU001234", File.ReadAllText(objSettings.strCustomerPathFile))
+        Assert.StartsWith("CU001234SHOP ONE ", File.ReadAllText(objSettings.strCustomerPathFile))
         Assert.DoesNotContain("009999", File.ReadAllText(objSettings.strCustomerPathFile))
         Assert.Equal(File.ReadAllLines(Host("OUT/ITEMS.DAT")), File.ReadAllLines(objSettings.strItemPathFile))
         Assert.Equal(File.ReadAllLines(Host("OUT/SCANS.DAT")), File.ReadAllLines(objSettings.strUPCPathFile))
