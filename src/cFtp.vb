@@ -85,6 +85,7 @@ Public Class cFtp
 
         If hFtp = 0 Then
             InternetCloseHandle(hInternet)
+            hInternet = 0
             Return False
         End If
 
@@ -130,7 +131,7 @@ Public Class cFtp
 
         ' The file is opened again only to set its time. If that open fails, the download still
         ' counts as successful.
-        If hFile = 0 Then Return (True)
+        If hFile = -1 Then Return (True)
 
         oFileTime = SetTime(oDate)
         CloseHandle(hFile)
@@ -317,8 +318,8 @@ Public Class cFtp
     End Function
 
     ''' <summary>
-    ''' Reads the name as 2-byte characters, taking the first byte of each pair, and stops at the
-    ''' first zero byte. For example, bytes 65, 0, 66, 0, 0 give "AB".
+    ''' Reads the name as 2-byte little-endian characters and stops at the first zero character.
+    ''' For example, bytes 65, 0, 66, 0, 0, 0 give "AB".
     ''' </summary>
     Private Function ConvByteToStr(ByVal naByte As Byte()) As String
 
@@ -326,8 +327,8 @@ Public Class cFtp
 
         ConvByteToStr = ""
 
-        While naByte(nCount) > 0
-            ConvByteToStr = ConvByteToStr & Chr(naByte(nCount))
+        While nCount < MAX_PATH AndAlso (naByte(nCount) > 0 OrElse naByte(nCount + 1) > 0)
+            ConvByteToStr = ConvByteToStr & ChrW(CInt(naByte(nCount + 1)) * 256 + naByte(nCount))
             nCount = nCount + 2
         End While
 
