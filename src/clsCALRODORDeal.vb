@@ -166,9 +166,8 @@ Public Class clsDACdeals
                     ' *****
 
                 Catch ex As Exception
-                    ' A line too short for its fields ends the read. Deals loaded so far are kept,
-                    ' and the function still returns True.
-                    Exit Do
+                    ' A line too short for its fields is skipped and reading goes on.
+                    Continue Do
                     ' NOTHING TO CAPTURE
                     'DON'T STOP APPLICATION
                 End Try
@@ -178,9 +177,8 @@ Public Class clsDACdeals
                     Fstr = Lstr.Substring(pos, objDeal.mintDealNumberLength)
                     objDeal.mstrDealNumber = Fstr.PadLeft(objDeal.mintDealNumberLength)
                 Catch ex As Exception
-                    ' On a short line Fstr still holds the previous field's text, and that text is
-                    ' stored, padded.
-                    objDeal.mstrDealNumber = Fstr.PadLeft(objDeal.mintDealNumberLength)
+                    ' On a short line whatever text remains on the line is stored, padded.
+                    objDeal.mstrDealNumber = Lstr.Substring(Math.Min(pos, Lstr.Length)).PadLeft(objDeal.mintDealNumberLength)
                 End Try
                 'Deal
                 Try
@@ -188,7 +186,7 @@ Public Class clsDACdeals
                     Fstr = Lstr.Substring(pos, objDeal.mintDealLength)
                     objDeal.mstrDeal = Fstr.PadLeft(objDeal.mintDealLength)
                 Catch ex As Exception
-                    objDeal.mstrDeal = Fstr.PadLeft(objDeal.mintDealLength)
+                    objDeal.mstrDeal = Lstr.Substring(Math.Min(pos, Lstr.Length)).PadLeft(objDeal.mintDealLength)
                 End Try
                 'Start Date
                 Try
@@ -199,7 +197,7 @@ Public Class clsDACdeals
                     dteWork = FormatCALRODORDateToDate(Fstr)
                     objDeal.mstrStart = dteWork.Date
                 Catch ex As Exception
-                    objDeal.mstrStart = FormatCALRODORDateToDate(Fstr).ToString
+                    objDeal.mstrStart = FormatCALRODORDateToDate(Lstr.Substring(Math.Min(pos, Lstr.Length))).ToString
                 End Try
                 'End Date
                 Try
@@ -208,7 +206,7 @@ Public Class clsDACdeals
                     dteWork = FormatCALRODORDateToDate(Fstr)
                     objDeal.mstrEnd = dteWork.Date
                 Catch ex As Exception
-                    objDeal.mstrEnd = FormatCALRODORDateToDate(Fstr).ToString
+                    objDeal.mstrEnd = FormatCALRODORDateToDate(Lstr.Substring(Math.Min(pos, Lstr.Length))).ToString
                 End Try
 
                 ' ** add object to collection
@@ -217,6 +215,7 @@ Public Class clsDACdeals
                 End If
 
                 ' Every DE line is added, even one with a blank deal number.
+                objDeal.mblnHide = objSettings.strMode = "Customer Mode" AndAlso objDeal.mstrCustomers.IndexOf(objSettings.strCustNo) < 0
                 Me.Add(objDeal)
 
 

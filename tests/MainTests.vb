@@ -431,7 +431,8 @@ Public Class MainTests
         File.WriteAllText(objSettings.strLocalImportPath & "\S10L.TCK",
             "DE000001" & "DEAL ONE".PadRight(35) & "12601011261231" & vbCrLf & "DC000001001234" & vbCrLf & "DI000001123456" & vbCrLf &
             "DE000002" & "DEAL TWO".PadRight(35) & "12601011261231" & vbCrLf & "DC000002009999" & vbCrLf &
-            "DE000003" & "DEAL THREE".PadRight(35) & "12601011261231" & vbCrLf)
+            "DE000003" & "DEAL THREE".PadRight(35) & "12601011261231" & vbCrLf & "DC000003001234" & vbCrLf &
+            "DE000004" & "DEAL FOUR".PadRight(35) & "12601011261231" & vbCrLf)
         OpenMain()
         Start.tmrTicker.Interval = 100
         Dim colSeen As New HashSet(Of String)
@@ -442,7 +443,7 @@ Public Class MainTests
         Loop
         Assert.Contains("DEAL ONE (01/01/2026-12/31/2026)     Items: 123456", colSeen)
         Assert.Contains("DEAL THREE (01/01/2026-12/31/2026)     Items: ", colSeen)
-        Assert.DoesNotContain(colSeen, Function(t) t.Contains("DEAL TWO"))
+        Assert.DoesNotContain(colSeen, Function(t) t.Contains("DEAL TWO") OrElse t.Contains("DEAL FOUR"))
     End Sub
 
     <Fact>
