@@ -47,6 +47,7 @@ Public Class clsCALRODOREvents
 
             If blnWriteToLog Then
                 objEventLog.WriteEntry(pstrMessage, pintType, pintEventID)
+                Return True
             End If
 
         Catch ex As Exception
@@ -70,6 +71,7 @@ Public Class clsCALRODOREvents
                 Else
                     objEventLog.WriteEntry(pstrMessage, EventLogEntryType.Information, pintEventID)
                 End If
+                Return True
 
             End If
 
