@@ -24,6 +24,7 @@ Partial Public Class clsCALRODORExpressSettings
 
 			'MODE
 			If LoadRegistryValue(mstrRegNmMode, strResult, strMode, mstrError) = False Then Throw New System.Exception(mstrError)
+			If Not strResult = "" Then mstrMode = strResult
 
 			'SLSMNNO
 			If LoadRegistryValue(mstrRegNmSlsmnNo, strResult, mstrSlsmnNo, mstrError) = False Then Throw New System.Exception(mstrError)
