@@ -29,6 +29,7 @@ Partial Public Class clsCALRODORExpressSettings
                     If Not SetRegistryValueWithEncryption(mstrRegNmMode, strValue, mstrError) Then
                         Throw New Exception(mstrError)
                     End If
+                    mstrMode = strValue
 
                 Case "ModeIndex"
                     If Not SetRegistryValueWithEncryption(mstrRegNmModeIndex, strValue, mstrError) Then
