@@ -539,7 +539,7 @@ Partial Public Class clsCALRODORExpressSettings
         strMessage = mstrMessage
       End If
       If Not MoveLocalRCVFile() Then Throw New Exception("Sent but could not save to history. " & mstrError)
-      mstrMessage = strMessage
+      mstrMessage = strMessage & mstrMessage
       Return True
     Catch ex As System.Exception
       mstrError = ex.Message
@@ -644,6 +644,7 @@ Partial Public Class clsCALRODORExpressSettings
       ' send.
       Try
         For Each d In orders
+          If d.Name.StartsWith("H") Then Continue For
           strRemoteFile = d.Name.Substring(1, d.Name.Length - 1)
           strRemoteFile = "S" & strRemoteFile
           d.MoveTo(strLocalExportPath & "\" & strRemoteFile)
@@ -710,16 +711,15 @@ Partial Public Class clsCALRODORExpressSettings
             'If we have auto Label batch order, save to the autobatches folder as well
             strMsg = ""
             ' A 14th character of "A" marks an auto label batch order, which is also copied to the
-            ' auto batches folder. CopyTo does not overwrite, so an existing copy there throws
-            ' into the same Catch.
+            ' auto batches folder. An existing copy there is overwritten.
             strMsg = strLabelAutoBatchesPath & "\" & f.Name
-            f.CopyTo(strMsg)
+            f.CopyTo(strMsg, True)
           End If
           f.MoveTo(strFullyQualifiedLocalFilename)
         Next
       Catch ex As System.Exception
-        ' Returns True because the order was already sent. ExportOrders then replaces this message
-        ' with the send message.
+        ' Returns True because the order was already sent. ExportOrders then puts the send message
+        ' in front of this message.
         mstrMessage = "Order has been sent but couldn't be saved. " & ex.Message
         Return True
       End Try
