@@ -194,11 +194,12 @@ Partial Public Class clsCALRODORExpressSettings
                 mstrLogoIconFile &= "DE.ico"
             End If
             If System.IO.File.Exists(mstrLogoIconFile) = True Then
-                ' The flag is never cleared here. Once strLogoIconFile has been set, every read
-                ' builds a new Icon from the file.
+                ' The flag is cleared after the reload. Once strLogoIconFile has been set, the next
+                ' read builds a new Icon from the file.
                 If mblnLogoIconChanged = True Then
                     gico = Nothing
                     gico = New System.Drawing.Icon(mstrLogoIconFile)
+                    mblnLogoIconChanged = False
                 Else
                     If gico Is Nothing Then
                         gico = New System.Drawing.Icon(mstrLogoIconFile)
