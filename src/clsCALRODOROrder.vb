@@ -165,8 +165,7 @@ Public Class clsCALRODOROrder
 
                 'Reading Record type
                 Try
-                    ' An empty line makes Substring throw, which ends the read through Exit Do.
-                    ' Lines after it are not loaded, and the function still returns True.
+                    ' An empty line makes Substring throw, and the line is skipped.
                     strLineType = strBuffer.Substring(intPos, Me.mintRcdTypeLength)
                     mstrRcdType = strLineType.PadLeft(Me.mintRcdTypeLength)
                     Select Case mstrRcdType
@@ -179,7 +178,7 @@ Public Class clsCALRODOROrder
                     End Select
                 Catch ex As Exception
                     'Error probably EOF, we can ignore it
-                    Exit Do
+                    Continue Do
                 End Try
             Loop
 
@@ -443,7 +442,7 @@ Public Class clsCALRODOROrder
 
                 'Reading Record type
                 Try
-                    ' As in InternalLoadFromFile, an empty or failing line ends the read.
+                    ' As in InternalLoadFromFile, an empty or failing line is skipped.
                     strLineType = strBuffer.Substring(intPos, Me.mintRcdTypeLength)
                     mstrRcdType = strLineType.PadLeft(Me.mintRcdTypeLength)
                     Select Case mstrRcdType
@@ -489,7 +488,7 @@ Public Class clsCALRODOROrder
                     End Select
                 Catch ex As Exception
                     'Error probably EOF, we can ignore it
-                    Exit Do
+                    Continue Do
                 End Try
             Loop
 

@@ -83,15 +83,15 @@ Public Class clsCALRODOROrders
                 intStart = 0
                 strRcd = sr.ReadLine
                 Try
-                    ' A line too short to hold the record type ends the whole read. Orders already
-                    ' added are kept, and the method still returns True.
+                    ' A line too short to hold the record type is skipped, like any other
+                    ' non-header line.
                     strValue = strRcd.Substring(intStart, objCustAddr.mintRcdTypeLength)
                     objCustAddr.mstrRcdType = strValue.PadLeft(objCustAddr.mintRcdTypeLength)
                     If objCustAddr.mstrRcdType <> "H" Then
                         Continue Do
                     End If
                 Catch exp As Exception
-                    Exit Do
+                    Continue Do
                 End Try
                 Try
                     ' Each field starts where the previous one ended, so the blocks must stay in
@@ -101,7 +101,7 @@ Public Class clsCALRODOROrders
                     ' PadLeft only widens values shorter than the field width. Nothing is trimmed.
                     objCustAddr.mstrSlsmnNo = strValue.PadLeft(objCustAddr.mintSlsmnNoLength)
                 Catch exp As Exception
-                    objCustAddr.mstrSlsmnNo = strValue.PadLeft(objCustAddr.mintSlsmnNoLength)
+                    objCustAddr.mstrSlsmnNo = If(intStart < strRcd.Length, strRcd.Substring(intStart), "").PadRight(objCustAddr.mintSlsmnNoLength)
                 End Try
                 Try
 
@@ -109,28 +109,28 @@ Public Class clsCALRODOROrders
                     strValue = strRcd.Substring(intStart, objCustAddr.mintZeroesLength)
                     objCustAddr.mstrZeroes = strValue.PadLeft(objCustAddr.mintZeroesLength)
                 Catch exp As Exception
-                    objCustAddr.mstrZeroes = strValue.PadLeft(objCustAddr.mintZeroesLength)
+                    objCustAddr.mstrZeroes = If(intStart < strRcd.Length, strRcd.Substring(intStart), "").PadRight(objCustAddr.mintZeroesLength)
                 End Try
                 Try
                     intStart = intStart + objCustAddr.mintZeroesLength
                     strValue = strRcd.Substring(intStart, objCustAddr.mintCustNumberLength)
                     objCustAddr.mstrCustNumber = strValue.PadLeft(objCustAddr.mintCustNumberLength)
                 Catch exp As Exception
-                    objCustAddr.mstrCustNumber = strValue.PadLeft(objCustAddr.mintCustNumberLength)
+                    objCustAddr.mstrCustNumber = If(intStart < strRcd.Length, strRcd.Substring(intStart), "").PadRight(objCustAddr.mintCustNumberLength)
                 End Try
                 Try
                     intStart = intStart + objCustAddr.mintCustNumberLength
                     strValue = strRcd.Substring(intStart, objCustAddr.mintShipToLength)
                     objCustAddr.mstrShipTo = strValue.PadLeft(objCustAddr.mintShipToLength)
                 Catch exp As Exception
-                    objCustAddr.mstrShipTo = strValue.PadLeft(objCustAddr.mintShipToLength)
+                    objCustAddr.mstrShipTo = If(intStart < strRcd.Length, strRcd.Substring(intStart), "").PadRight(objCustAddr.mintShipToLength)
                 End Try
                 Try
                     intStart = intStart + objCustAddr.mintShipToLength
                     strValue = strRcd.Substring(intStart, objCustAddr.mintMessageLength)
                     objCustAddr.mstrMessage = strValue.PadLeft(objCustAddr.mintMessageLength)
                 Catch exp As Exception
-                    objCustAddr.mstrMessage = strValue.PadLeft(objCustAddr.mintMessageLength)
+                    objCustAddr.mstrMessage = If(intStart < strRcd.Length, strRcd.Substring(intStart), "").PadRight(objCustAddr.mintMessageLength)
                 End Try
 
                 Try
@@ -138,7 +138,7 @@ Public Class clsCALRODOROrders
                     strValue = strRcd.Substring(intStart, objCustAddr.mintCreateDateLength)
                     objCustAddr.mstrCreateDate = strValue.PadLeft(objCustAddr.mintCreateDateLength)
                 Catch exp As Exception
-                    objCustAddr.mstrCreateDate = strValue.PadLeft(objCustAddr.mintCreateDateLength)
+                    objCustAddr.mstrCreateDate = If(intStart < strRcd.Length, strRcd.Substring(intStart), "").PadRight(objCustAddr.mintCreateDateLength)
                 End Try
 
                 Try
@@ -146,7 +146,7 @@ Public Class clsCALRODOROrders
                     strValue = strRcd.Substring(intStart, objCustAddr.mintRouteLength)
                     objCustAddr.mstrRoute = strValue.PadLeft(objCustAddr.mintRouteLength)
                 Catch exp As Exception
-                    objCustAddr.mstrRoute = strValue.PadLeft(objCustAddr.mintRouteLength)
+                    objCustAddr.mstrRoute = If(intStart < strRcd.Length, strRcd.Substring(intStart), "").PadRight(objCustAddr.mintRouteLength)
                 End Try
 
                 Try
@@ -155,7 +155,7 @@ Public Class clsCALRODOROrders
                     objCustAddr.mstrPONumber = strValue.PadLeft(objCustAddr.mintPONumberLength)
 
                 Catch exp As Exception
-                    objCustAddr.mstrPONumber = strValue.PadLeft(objCustAddr.mintPONumberLength)
+                    objCustAddr.mstrPONumber = If(intStart < strRcd.Length, strRcd.Substring(intStart), "").PadRight(objCustAddr.mintPONumberLength)
                 End Try
 
 
