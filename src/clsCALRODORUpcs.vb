@@ -113,7 +113,7 @@ Public Class clsCALRODORUpcs
                     strTest = strString.Substring(intPosition, objUPC.mintUPCcodeLength)
                     objUPC.mstrUPCcode = strTest.PadLeft(objUPC.mintUPCcodeLength)
                 Catch ex As Exception
-                    objUPC.mstrUPCcode = strTest
+                    objUPC.mstrUPCcode = ""
                 End Try
                 Try
                     ' The offset is advanced inside each Try before reading, so a failed field
@@ -122,35 +122,35 @@ Public Class clsCALRODORUpcs
                     strTest = strString.Substring(intPosition, objUPC.mintItemNoLength)
                     objUPC.mstrItemNo = strTest.PadLeft(objUPC.mintItemNoLength)
                 Catch ex As Exception
-                    objUPC.mstrItemNo = strTest.PadLeft(objUPC.mintItemNoLength)
+                    objUPC.mstrItemNo = "".PadLeft(objUPC.mintItemNoLength)
                 End Try
                 Try
                     intPosition = intPosition + objUPC.mintItemNoLength
                     strTest = strString.Substring(intPosition, objUPC.mintUnitLength)
                     objUPC.mstrUnit = strTest.PadLeft(objUPC.mintUnitLength)
                 Catch ex As Exception
-                    objUPC.mstrUnit = strTest.PadLeft(objUPC.mintUnitLength)
+                    objUPC.mstrUnit = "".PadLeft(objUPC.mintUnitLength)
                 End Try
                 Try
                     intPosition = intPosition + objUPC.mintUnitLength
                     strTest = strString.Substring(intPosition, objUPC.mintEffDateLength)
                     objUPC.mstrEffDate = strTest.PadLeft(objUPC.mintEffDateLength)
                 Catch ex As Exception
-                    objUPC.mstrEffDate = strTest.PadLeft(objUPC.mintEffDateLength)
+                    objUPC.mstrEffDate = "".PadLeft(objUPC.mintEffDateLength)
                 End Try
                 Try
                     intPosition = intPosition + objUPC.mintEffDateLength
                     strTest = strString.Substring(intPosition, objUPC.mintSeqNoLength)
                     objUPC.mstrSeqNo = strTest.PadLeft(objUPC.mintSeqNoLength)
                 Catch ex As Exception
-                    objUPC.mstrSeqNo = strTest.PadLeft(objUPC.mintSeqNoLength)
+                    objUPC.mstrSeqNo = "".PadLeft(objUPC.mintSeqNoLength)
                 End Try
                 Try
                     intPosition = intPosition + objUPC.mintSeqNoLength
                     strTest = strString.Substring(intPosition, objUPC.mintStatusLength)
                     objUPC.mstrStatus = strTest.PadLeft(objUPC.mintStatusLength)
                 Catch ex As Exception
-                    objUPC.mstrStatus = strTest.PadLeft(objUPC.mintStatusLength)
+                    objUPC.mstrStatus = "".PadLeft(objUPC.mintStatusLength)
                 End Try
 
 
@@ -181,7 +181,10 @@ Public Class clsCALRODORUpcs
             ' on every search. If loading fails, the search still runs over whatever was added.
             If mcol.Count = 0 Then
                 'Load Array with UPC records
-                If getObjects(objSettings.strUPCPathFile) = False Then mstrError = "Can't load UPC file"
+                If getObjects(objSettings.strUPCPathFile) = False Then
+                    mblnError = True
+                    mstrError = mstrError & "::Can't load UPC file"
+                End If
             End If
             For Each objUPC As clsDACUPC In mcol
                 Dim strUPCcode As String
