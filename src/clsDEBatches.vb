@@ -33,9 +33,9 @@ Public Class clsDEBatches
 
             If mdt Is Nothing Then
                 mdt = New DataTable
-                ' mstrFilename is a bare name, so File.OpenText resolves it against the current
-                ' directory. A failed load leaves an empty table.
-                Call Load(mstrFilename)
+                ' mstrLocalFile joins the local import path and the file name. A failed load
+                ' leaves an empty table.
+                Call Load(mstrLocalFile)
             End If
             Return mdt
         End Get
@@ -116,7 +116,7 @@ Public Class clsDEBatches
                 mdt = New DataTable
             End If
             If mdt.Rows.Count = 0 Then
-                Call Load(mstrFilename)
+                Call Load(mstrLocalFile)
             End If
             ' Row indexes are zero-based. An out-of-range index returns a blank item with the
             ' error in strError.
@@ -133,8 +133,8 @@ Public Class clsDEBatches
     Private Function InternalLoad(ByVal pstrFilename As String) As Boolean
         Try
             'Add columns
-            Dim intColumns As Integer = 0
-            ' Adds columns 0 to 3, one for each field read from a line.
+            Dim intColumns As Integer = mdt.Columns.Count
+            ' Adds any of columns 0 to 3 not yet present, one for each field read from a line.
             Do Until intColumns > 3
                 mdt.Columns.Add(strBDTColumn(intColumns))
                 intColumns = intColumns + 1
@@ -147,7 +147,9 @@ Public Class clsDEBatches
 
         Try
             'Load data
-            InternalLoadFromFile(pstrFilename)
+            If InternalLoadFromFile(pstrFilename) = False Then
+                Return False
+            End If
 
         Catch ex As Exception
             mstrError = "Error: InternalLoad - problem with Item.DAT file. " & ex.Message
@@ -180,8 +182,8 @@ Public Class clsDEBatches
                 For intCount = 0 To 3
                     Try
                         If intCount = 0 Then
-                            ' A line too short for the first field, such as a blank line, ends the
-                            ' whole read, so later lines are never loaded.
+                            ' A line too short for the first field, such as a blank line, is
+                            ' skipped and reading continues with the next line.
                             Try
                                 'It's the first node
                                 intColumnLength = Val(strBDTColumnLength(intCount))
@@ -194,7 +196,7 @@ Public Class clsDEBatches
                                 End If
                             Catch ex As Exception
                                 'Skip empty
-                                GoTo EXITDO
+                                GoTo NEXTI
                             End Try
                         Else
                             Try
