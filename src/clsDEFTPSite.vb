@@ -948,6 +948,7 @@ Public Class clsDEFTPSite
                 ' Error message already loaded into strError
                 mstrMessage &= "Failed to load users." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New System.Exception(mstrMessage)
             End If
 
@@ -1060,6 +1061,7 @@ Public Class clsDEFTPSite
                 ' Error message already loaded into strError
                 mstrMessage &= "Failed to delete user account." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New System.Exception(mstrMessage)
             End If
 
@@ -1156,6 +1158,7 @@ Public Class clsDEFTPSite
                 ' Error message already loaded into strError
                 mstrMessage &= "Failed to load orders." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New System.Exception(mstrMessage)
             End If
 
@@ -1216,6 +1219,7 @@ Public Class clsDEFTPSite
                 ' Error message already loaded into strError
                 mstrMessage &= "Failed to load orders." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New System.Exception(mstrMessage)
             End If
 
@@ -1397,6 +1401,7 @@ Public Class clsDEFTPSite
                 ' Error message already loaded into strError
                 mstrMessage &= "Failed to load INI files." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New System.Exception(mstrMessage)
             End If
 
@@ -1531,6 +1536,7 @@ Public Class clsDEFTPSite
                 ' Error message already loaded into strError
                 mstrMessage &= "Failed to load custom INI file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New System.Exception(mstrMessage)
             End If
 
@@ -1754,6 +1760,7 @@ SuccessFinishI:
                 ' Error message already loaded into strError
                 mstrMessage &= "Failed to delete user account." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New System.Exception(mstrMessage)
             End If
 
@@ -1837,6 +1844,7 @@ SuccessFinishI:
                 ' Error message already loaded into strError
                 mstrMessage &= "Failed to publish file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New System.Exception(mstrMessage)
             End If
 
@@ -1925,6 +1933,7 @@ SuccessFinishI:
                 ' Error message already loaded into strError
                 mstrMessage &= "Failed to publish file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New System.Exception(mstrMessage)
             End If
 

@@ -115,6 +115,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage &= "Failed to upload file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
 
@@ -164,6 +165,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage &= "Failed to download file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
 
@@ -213,6 +215,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage &= "Failed to delete file." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
 
@@ -760,6 +763,7 @@ Public Class clsFTPUploadV5
             Else
                 mstrMessage &= "Failed to load orders." & vbCrLf
                 mstrMessageDetail = mftp.LastErrorText
+                DisconnectFromHost()
                 Throw New Exception(mstrMessage)
             End If
 
