@@ -272,6 +272,7 @@ Public Class clsDEItems
             Select Case tstrBarcode.Length
                 Case 6
                     tstrBarcode = ExpandUPC(tstrBarcode)
+                    tstrTestBarCD = tstrBarcode
                     If tstrBarcode.Length > 0 Then
                         tclsDACUPC = objSettings.objScans.FindUPC(tstrBarcode)
                         If tclsDACUPC.mstrItemNo <> strNull Then
@@ -282,7 +283,8 @@ Public Class clsDEItems
                             End If
                         End If
 
-                        tstrBarcode = CalculateCheckDigit(tstrBarcode)
+                        tstrBarcode = CalculateCheckDigit(tstrTestBarCD)
+                        tstrTestBarCD = tstrBarcode
                         If tstrBarcode.Length > 0 Then
                             tclsDACUPC = objSettings.objScans.FindUPC(tstrBarcode)
                             If tclsDACUPC.mstrItemNo <> strNull Then
@@ -295,7 +297,7 @@ Public Class clsDEItems
                             ' Substring(1, 10) drops the first character and keeps ten. A code
                             ' shorter than eleven characters throws, and the outer handler returns
                             ' an empty item.
-                            tstrBarcode = tstrBarcode.Substring(1, 10)
+                            tstrBarcode = tstrTestBarCD.Substring(1, 10)
                             If tstrBarcode.Length > 0 Then
                                 tclsDACUPC = objSettings.objScans.FindUPC(tstrBarcode)
                                 If tclsDACUPC.mstrItemNo <> strNull Then
@@ -350,6 +352,7 @@ Public Class clsDEItems
                     ' "01234565" gives "123456".
                     tstrBarcode = tstrInputBarcode.Substring(1, 6)
                     tstrBarcode = ExpandUPC(tstrBarcode)
+                    tstrTestBarCD = tstrBarcode
                     If tstrBarcode.Length > 0 Then
                         tclsDACUPC = objSettings.objScans.FindUPC(tstrBarcode)
                         If tclsDACUPC.mstrItemNo <> strNull Then
@@ -360,7 +363,7 @@ Public Class clsDEItems
                             End If
                         End If
 
-                        tstrBarcode = CalculateCheckDigit(tstrBarcode)
+                        tstrBarcode = CalculateCheckDigit(tstrTestBarCD)
                         tstrTestBarCD = ""
                         If tstrBarcode.Length > 0 Then
                             tclsDACUPC = objSettings.objScans.FindUPC(tstrBarcode)
