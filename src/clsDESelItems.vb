@@ -322,6 +322,7 @@ Public Class clsDESelItems
                 If dr Is Nothing Then
                     Throw New Exception("not found")
                 End If
+                dr(enumDTColumns.inteColQty) = Val(dr(enumDTColumns.inteColQty)) + Val(pstrQty)
             Else
                 'adding existing unit to qty
                 dr(enumDTColumns.inteColQty) = Val(dr(enumDTColumns.inteColQty)) + Val(pstrQty)
