@@ -129,8 +129,11 @@ Public Class clsDESheets
             End If
 
 
-            Dim dr As DataRow
-            dr = mdt.Rows.Find(strFindTheseValues)
+            Dim dr As DataRow = Nothing
+            Dim drFound() As DataRow = mdt.Select("Name = '" & strFindTheseValues(0).Replace("'", "''") & "'")
+            If drFound.Length > 0 Then
+                dr = drFound(0)
+            End If
 
             If dr Is Nothing Then
                 dr = mdt.NewRow
@@ -158,7 +161,9 @@ Public Class clsDESheets
         End Try
 
         Try
-            InternalLoadFromFile(mstrPath)
+            If Not InternalLoadFromFile(mstrPath) Then
+                Return False
+            End If
         Catch ex As Exception
             mstrError = "Error: InternalLoadItems - problem with Item.DAT file. " & ex.Message
             Return False
