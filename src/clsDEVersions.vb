@@ -124,8 +124,13 @@ Public Class clsDEVersions
             End If
 
 
-            Dim dr As DataRow
-            dr = mdt.Rows.Find(strFindTheseValues)
+            Dim dr As DataRow = Nothing
+            For Each drRow As DataRow In mdt.Rows
+                If drRow(0).ToString() = strFindTheseValues(0) Then
+                    dr = drRow
+                    Exit For
+                End If
+            Next
 
             If dr Is Nothing Then
                 dr = mdt.NewRow
@@ -153,7 +158,9 @@ Public Class clsDEVersions
         End Try
 
         Try
-            InternalLoadFromFile(mstrPath)
+            If Not InternalLoadFromFile(mstrPath) Then
+                Throw New Exception(mstrError)
+            End If
         Catch ex As Exception
             mstrError = "Error: InternalLoadItems - problem with Item.DAT file. " & ex.Message
             Return False
