@@ -162,7 +162,7 @@ Public Class clsDOLabel
 
     Public ReadOnly Property sngLabWidthPixels() As Single
         Get
-            Return sngLabWidth * 12.138
+            Return sngLabWidth * 72.89
         End Get
     End Property
 
@@ -304,18 +304,18 @@ Public Class clsDOLabel
                 mstrDialog = elemFile.Elements(xNameDialog).Value
                 mstrPathFile = elemFile.Elements(xNamePathFile).Value
                 mstrDescription = elemFile.Elements(xNameDescription).Value
-                msngPgHeight = CSng(elemFile.Elements(xNamePgHeight).Value)
-                msngPgWidth = CSng(elemFile.Elements(xNamePgWidth).Value)
+                msngPgHeight = XmlConvert.ToSingle(elemFile.Elements(xNamePgHeight).Value)
+                msngPgWidth = XmlConvert.ToSingle(elemFile.Elements(xNamePgWidth).Value)
                 mintRows = CInt(elemFile.Elements(xNameRows).Value)
                 mintCols = CInt(elemFile.Elements(xNameCols).Value)
-                msngRowSpace = CSng(elemFile.Elements(xNameRowSpace).Value)
-                msngColSpace = CSng(elemFile.Elements(xNameColSpace).Value)
-                msngLabHeight = CSng(elemFile.Elements(xNameLabHeight).Value)
-                msngLabWidth = CSng(elemFile.Elements(xNameLabWidth).Value)
-                msngMarTop = CSng(elemFile.Elements(xNameMarTop).Value)
-                msngMarBottom = CSng(elemFile.Elements(xNameMarBottom).Value)
-                msngMarLeft = CSng(elemFile.Elements(xNameMarLeft).Value)
-                msngMarRight = CSng(elemFile.Elements(xNameMarRight).Value)
+                msngRowSpace = XmlConvert.ToSingle(elemFile.Elements(xNameRowSpace).Value)
+                msngColSpace = XmlConvert.ToSingle(elemFile.Elements(xNameColSpace).Value)
+                msngLabHeight = XmlConvert.ToSingle(elemFile.Elements(xNameLabHeight).Value)
+                msngLabWidth = XmlConvert.ToSingle(elemFile.Elements(xNameLabWidth).Value)
+                msngMarTop = XmlConvert.ToSingle(elemFile.Elements(xNameMarTop).Value)
+                msngMarBottom = XmlConvert.ToSingle(elemFile.Elements(xNameMarBottom).Value)
+                msngMarLeft = XmlConvert.ToSingle(elemFile.Elements(xNameMarLeft).Value)
+                msngMarRight = XmlConvert.ToSingle(elemFile.Elements(xNameMarRight).Value)
                 mblnPrintLabelMargin = CBool(elemFile.Elements(xNamePrintLabelMargin).Value)
                 mblnPrintPageMargin = CBool(elemFile.Elements(xNamePrintPageMargin).Value)
             Next 'file
@@ -423,6 +423,9 @@ Public Class clsDOLabel
     ''' </summary>
     Public Function ShowPage() As String
         Dim strImagePath As String = objSettings.strLabelSheetPath & "\Page.gif"
+        Dim bm As Bitmap = Nothing
+        Dim objGraphic As Graphics = Nothing
+        Dim pn As Pen = Nothing
         Try
 
             Const intLeft As Integer = 0
@@ -432,10 +435,11 @@ Public Class clsDOLabel
             ' constructor then throws.
             Dim intWidth As Integer = (sngPgWidth * 25)
             Dim intHeight As Integer = (sngPgHeight * 25)
-            Dim bm As New Bitmap(intWidth, intHeight)
-            Dim objGraphic As Graphics = Graphics.FromImage(bm)
-            Dim pn As Pen
-            objGraphic.FillRectangle(New SolidBrush(Color.Bisque), intLeft, intTop, intWidth, intHeight)
+            bm = New Bitmap(intWidth, intHeight)
+            objGraphic = Graphics.FromImage(bm)
+            Using brBack As New SolidBrush(Color.Bisque)
+                objGraphic.FillRectangle(brBack, intLeft, intTop, intWidth, intHeight)
+            End Using
 
             ' DRAW PEN
             pn = New Pen(Color.Black, 1)
@@ -498,6 +502,10 @@ Public Class clsDOLabel
         Catch ex As Exception
             mstrError = ex.Message
             Return strImagePath
+        Finally
+            If pn IsNot Nothing Then pn.Dispose()
+            If objGraphic IsNot Nothing Then objGraphic.Dispose()
+            If bm IsNot Nothing Then bm.Dispose()
         End Try
 
     End Function
