@@ -231,7 +231,7 @@ Public Class clsDOLabelData
             mstrError = ex.Message
             ' On a bad index this returns a new row with the same columns that is not added to the
             ' table. Changes to it are not kept.
-            Row = mdtData.NewRow
+            Row = dtData.NewRow
         End Try
     End Function
 #End Region
