@@ -22,34 +22,34 @@ Public Class clsFTP2
     Private Const PassiveConnection = True
 
     Private Structure FILETIME
-        Dim dwLowDateTime As Long
-        Dim dwHighDateTime As Long
+        Dim dwLowDateTime As Integer
+        Dim dwHighDateTime As Integer
     End Structure
 
     Private Structure WIN32_FIND_DATA
-        Dim dwFileAttributes As Long
+        Dim dwFileAttributes As Integer
         Dim ftCreationTime As FILETIME
         Dim ftLastAccessTime As FILETIME
         Dim ftLastWriteTime As FILETIME
-        Dim nFileSizeHigh As Long
-        Dim nFileSizeLow As Long
-        Dim dwReserved0 As Long
-        Dim dwReserved1 As Long
+        Dim nFileSizeHigh As Integer
+        Dim nFileSizeLow As Integer
+        Dim dwReserved0 As Integer
+        Dim dwReserved1 As Integer
         <VBFixedString(MAX_PATH), System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=MAX_PATH)> Dim cFileName As String
         <VBFixedString(14), System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=14)> Dim cAlternate As String
     End Structure
 
 
-    Private Declare Function InternetCloseHandle Lib "wininet" (ByRef hInet As Long) As Long
+    Private Declare Function InternetCloseHandle Lib "wininet" (ByVal hInet As IntPtr) As Integer
     Private Declare Function InternetConnect Lib "wininet.dll" Alias "InternetConnectA" _
-        (ByVal hInternetSession As Long, _
+        (ByVal hInternetSession As IntPtr, _
     ByVal sServerName As String, ByVal nServerPort As Integer, _
-    ByVal sUserName As String, ByVal sPassword As String, ByVal lService As Long, _
-    ByVal lFlags As Long, ByVal lContext As Long) As Long
+    ByVal sUserName As String, ByVal sPassword As String, ByVal lService As Integer, _
+    ByVal lFlags As Integer, ByVal lContext As IntPtr) As IntPtr
 
     Private Declare Function InternetOpen Lib "wininet.dll" Alias "InternetOpenA" _
-(ByVal sAgent As String, ByVal lAccessType As Long, ByVal _
-sProxyName As String, ByVal sProxyBypass As String, ByVal lFlags As Long) As Long
+(ByVal sAgent As String, ByVal lAccessType As Integer, ByVal _
+sProxyName As String, ByVal sProxyBypass As String, ByVal lFlags As Integer) As IntPtr
 
     'Ftp Functions
     Private Declare Function FtpSetCurrentDirectory Lib "wininet.dll" Alias "FtpSetCurrentDirectoryA" (ByVal hFtpSession As Long, ByVal lpszDirectory As String) As Boolean
@@ -61,7 +61,7 @@ sProxyName As String, ByVal sProxyBypass As String, ByVal lFlags As Long) As Lon
     Private Declare Function FtpGetFile Lib "wininet.dll" Alias "FtpGetFileA" (ByVal hConnect As Long, ByVal lpszRemoteFile As String, ByVal lpszNewFile As String, ByVal fFailIfExists As Long, ByVal dwFlagsAndAttributes As Long, ByVal dwFlags As Long, ByRef dwContext As Long) As Boolean
     Private Declare Function FtpPutFile Lib "wininet.dll" Alias "FtpPutFileA" (ByVal hConnect As Long, ByVal lpszLocalFile As String, ByVal lpszNewRemoteFile As String, ByVal dwFlags As Long, ByVal dwContext As Long) As Boolean
     Private Declare Function InternetGetLastResponseInfo Lib "wininet.dll" Alias "InternetGetLastResponseInfoA" (ByVal lpdwError As Long, ByVal lpszBuffer As String, ByVal lpdwBufferLength As Long) As Boolean
-    Private Declare Function FtpFindFirstFile Lib "wininet.dll" Alias "FtpFindFirstFileA" (ByVal hFtpSession As Long, ByVal lpszSearchFile As String, ByVal lpFindFileData As WIN32_FIND_DATA, ByVal dwFlags As Long, ByVal dwContent As Long) As Long
+    Private Declare Function FtpFindFirstFile Lib "wininet.dll" Alias "FtpFindFirstFileA" (ByVal hFtpSession As IntPtr, ByVal lpszSearchFile As String, ByRef lpFindFileData As WIN32_FIND_DATA, ByVal dwFlags As Integer, ByVal dwContent As IntPtr) As IntPtr
     Private Declare Function InternetFindNextFile Lib "wininet.dll" Alias "InternetFindNextFileA" (ByVal hFind As Long, ByVal lpvFindData As WIN32_FIND_DATA) As Long
 
     ''' <summary>
@@ -70,9 +70,9 @@ sProxyName As String, ByVal sProxyBypass As String, ByVal lFlags As Long) As Lon
     ''' the default Boolean value.
     ''' </summary>
     Public Function DownloadNow() As Boolean
-        Dim hInternet As Long
-        Dim hFtpSession As Long
-        Dim hFind As Long
+        Dim hInternet As IntPtr
+        Dim hFtpSession As IntPtr
+        Dim hFind As IntPtr
         Dim pData As WIN32_FIND_DATA
         Dim sAgent As String
 
@@ -85,25 +85,25 @@ sProxyName As String, ByVal sProxyBypass As String, ByVal lFlags As Long) As Lon
             hInternet = InternetOpen(sAgent, INTERNET_OPEN_TYPE_DIRECT, vbNullString, _
               vbNullString, 0)
 
-            If hInternet = 0 Then
+            If hInternet = IntPtr.Zero Then
                 MsgBox("InternetOpen FAILED.")
                 Exit Function
             End If
 
             ' Connect with FTP
             hFtpSession = InternetConnect(hInternet, "203.0.113.10", 0, "<FTP_USER>", _
-                    "<FTP_PASSWORD>", INTERNET_SERVICE_FTP, 0, 0)
+                    "<FTP_PASSWORD>", INTERNET_SERVICE_FTP, 0, IntPtr.Zero)
 
-            If hFtpSession = 0 Then
+            If hFtpSession = IntPtr.Zero Then
                 MsgBox("InternetConnect FAILED.")
                 Exit Function
             End If
 
             ' The "*" pattern matches every entry in the current remote directory, and pData
             ' receives only the first match.
-            hFind = FtpFindFirstFile(hFtpSession, "*", pData, 0, 0)
+            hFind = FtpFindFirstFile(hFtpSession, "*", pData, 0, IntPtr.Zero)
 
-            If hFind = 0 Then
+            If hFind = IntPtr.Zero Then
                 MsgBox("FtpFindFirstFile FAILED.")
                 Exit Function
             End If
@@ -119,6 +119,10 @@ sProxyName As String, ByVal sProxyBypass As String, ByVal lFlags As Long) As Lon
             mstrError = ex.Message
             Return False
 
+        Finally
+            If hFind <> IntPtr.Zero Then InternetCloseHandle(hFind)
+            If hFtpSession <> IntPtr.Zero Then InternetCloseHandle(hFtpSession)
+            If hInternet <> IntPtr.Zero Then InternetCloseHandle(hInternet)
         End Try
 
 
