@@ -107,6 +107,11 @@ Public Class clsFTPUploadV1
             Return True
         Catch ex As Exception
             mstrError = ex.Message
+            Try
+                If requestFTP IsNot Nothing Then requestFTP.Abort()
+                If stream IsNot Nothing Then stream.Dispose()
+            Catch
+            End Try
             Return False
         End Try
 
