@@ -36,7 +36,7 @@ Public Class clsFTPUploadV2
             AddHandler myclient.UploadProgressChanged, AddressOf UploadProgressCallback
 
             ' Call UploadFileAsync
-            myclient.UploadFileAsync(uri, "PUT", fileName)
+            myclient.UploadFileAsync(uri, If(uri.Scheme = Uri.UriSchemeFtp, WebRequestMethods.Ftp.UploadFile, "PUT"), fileName)
             strMessage &= "File Upload started " & Now.ToString & vbNewLine
 
         Catch ex As Exception
