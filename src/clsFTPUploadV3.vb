@@ -52,8 +52,8 @@ Public Class clsFTPUploadV3
             Dim pCmd As String = "Cmd.exe"
             ' "/c" closes the console when ftp ends; the debug form "/k" keeps it open. The script
             ' path is not quoted, so a path with spaces splits the argument.
-            Dim pArgs As String = "/c ftp -s:" & strScriptPathFile & " " & objSettings.strHostFTPSite
-            If pblnDebug = True Then pArgs = "/k ftp -s:" & strScriptPathFile & " " & objSettings.strHostFTPSite
+            Dim pArgs As String = "/c ftp -s:""" & strScriptPathFile & """ " & objSettings.strHostFTPSite
+            If pblnDebug = True Then pArgs = "/k ftp -s:""" & strScriptPathFile & """ " & objSettings.strHostFTPSite
             mtShellAndWait.bNoTerminate = False
             mtShellAndWait.bLogFile = True
             mtShellAndWait.sLogFile = strLogPathFile
@@ -76,7 +76,7 @@ Public Class clsFTPUploadV3
 
             CreateFTPBatchFileConnect(strScriptPathFile, strSubDir)
 
-            ShellAndWait(mtShellAndWait)
+            Dim blnOK As Boolean = ShellAndWait(mtShellAndWait)
 
             If Not pblnDebug Then
                 DeleteFile(strDir)
@@ -85,8 +85,9 @@ Public Class clsFTPUploadV3
             ' The script holds the login lines, so it is removed after every run.
             DeleteFile(strScriptPathFile)
 
-            ' True only means the script ran; the ftp result is recorded only in DEftp.log.
-            Return True
+            ' The result is the ShellAndWait result; ftp details are recorded in DEftp.log.
+            If Not blnOK Then mstrError = "ftp did not run, see " & strLogPathFile
+            Return blnOK
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -103,8 +104,8 @@ Public Class clsFTPUploadV3
             Dim strScriptPathFile As String = pstrPathFile.Replace(pstrFile, "DEscript.txt")
             Dim strLogPathFile As String = pstrPathFile.Replace(pstrFile, "DEftp.log")
             Dim pCmd As String = "Cmd.exe"
-            Dim pArgs As String = "/c ftp -s:" & strScriptPathFile & " " & objSettings.strHostFTPSite
-            If pblnDebug = True Then pArgs = "/k ftp -s:" & strScriptPathFile & " " & objSettings.strHostFTPSite
+            Dim pArgs As String = "/c ftp -s:""" & strScriptPathFile & """ " & objSettings.strHostFTPSite
+            If pblnDebug = True Then pArgs = "/k ftp -s:""" & strScriptPathFile & """ " & objSettings.strHostFTPSite
             mtShellAndWait.bNoTerminate = False
             mtShellAndWait.bLogFile = True
             mtShellAndWait.sLogFile = strLogPathFile
@@ -131,17 +132,17 @@ Public Class clsFTPUploadV3
                 CreateFTPBatchFilePut(strDir, strScriptPathFile, strSubDir)
             End If
 
-            ShellAndWait(mtShellAndWait)
+            Dim blnOK As Boolean = ShellAndWait(mtShellAndWait)
 
-            If Not pblnDebug Then
-                ' The local file is removed whatever ftp did, because the ShellAndWait result is
-                ' not checked.
+            If Not pblnDebug AndAlso blnOK Then
+                ' The local file is removed only when ShellAndWait reports success.
                 DeleteFile(strDir)
             End If
 
             DeleteFile(strScriptPathFile)
 
-            Return True
+            If Not blnOK Then mstrError = "ftp did not run, see " & strLogPathFile
+            Return blnOK
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -171,9 +172,8 @@ Public Class clsFTPUploadV3
             System.IO.File.WriteAllText(pstrScriptPathFile, strData)
 
         Catch ex As Exception
-            ' Errors are recorded but not rethrown, so the caller still runs ftp with whatever
-            ' script is on disk.
             mstrError = ex.Message
+            Throw
         End Try
     End Sub
 
@@ -197,8 +197,8 @@ Public Class clsFTPUploadV3
                 System.IO.File.WriteAllText(pstrPathFile, strData)
             Else
                 If Not System.IO.File.Exists(pstrPathFile) Then
-                    ' This throw lands in this method's own catch, so no new script is written and
-                    ' Upload never sees the exception.
+                    ' This throw is recorded in this method's catch and passed on, so no new script
+                    ' is written and Upload stops before running ftp.
                     Throw New Exception("The file doesn't exist, file not sent: " & pstrPathFile)
                 End If
             End If
@@ -227,6 +227,7 @@ Public Class clsFTPUploadV3
 
         Catch ex As Exception
             mstrError = ex.Message
+            Throw
         End Try
     End Sub
 
@@ -284,6 +285,7 @@ Public Class clsFTPUploadV3
 
         Catch ex As Exception
             mstrError = ex.Message
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -313,8 +315,8 @@ Public Class clsFTPUploadV3
             Dim strScriptPathFile As String = pstrPathFile.Replace(pstrFile, "DEscript.txt")
             Dim strLogPathFile As String = pstrPathFile.Replace(pstrFile, "DEftp.log")
             Dim pCmd As String = "Cmd.exe"
-            Dim pArgs As String = "/c ftp -s:" & strScriptPathFile & " " & objSettings.strHostFTPSite
-            If pblnDebug = True Then pArgs = "/k ftp -s:" & strScriptPathFile & " " & objSettings.strHostFTPSite
+            Dim pArgs As String = "/c ftp -s:""" & strScriptPathFile & """ " & objSettings.strHostFTPSite
+            If pblnDebug = True Then pArgs = "/k ftp -s:""" & strScriptPathFile & """ " & objSettings.strHostFTPSite
             mtShellAndWait.bNoTerminate = False
             mtShellAndWait.bLogFile = True
             mtShellAndWait.sLogFile = strLogPathFile
@@ -326,6 +328,7 @@ Public Class clsFTPUploadV3
             If pstrURI.ToUpper.IndexOf("/OUT/") > 0 Then
                 strSubDir = "OUT"
             ElseIf pstrURI.ToUpper.IndexOf("/IN/") > 0 Then
+                strSubDir = "IN"
             ElseIf pstrURI.ToUpper.IndexOf("/DEVICES/") > 0 Then
                 strSubDir = "DEVICES"
             Else
@@ -355,10 +358,10 @@ Public Class clsFTPUploadV3
     Private Sub CreateFTPBatchFileGet(ByVal pstrPathFile As String, ByVal pstrScriptPathFile As String, ByVal pstrFile As String, ByVal pstrSubDir As String)
 
         Try
-            ' An existing local copy is kept by inserting "C" after every dot in the path, e.g.
-            ' "C:\in\a.dat" becomes "C:\in\a.Cdat". Dots in folder names change too. Any older
+            ' An existing local copy is kept by inserting "C" after every dot in the file name, e.g.
+            ' "C:\in\a.dat" becomes "C:\in\a.Cdat". Dots in folder names are kept. Any older
             ' backup is deleted first so Copy does not fail on an existing file.
-            Dim strPostPathFile As String = pstrPathFile.Replace(".", ".C")
+            Dim strPostPathFile As String = Path.Combine(Path.GetDirectoryName(pstrPathFile), Path.GetFileName(pstrPathFile).Replace(".", ".C"))
             If System.IO.File.Exists(pstrPathFile) Then
                 System.IO.File.Delete(strPostPathFile)
                 System.IO.File.Copy(pstrPathFile, strPostPathFile)
@@ -383,6 +386,7 @@ Public Class clsFTPUploadV3
 
         Catch ex As Exception
             mstrError = ex.Message
+            Throw
         End Try
     End Sub
 

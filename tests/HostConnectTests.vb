@@ -273,6 +273,11 @@ Public Class HostConnectTests
             frm.btnTestDL.PerformClick()
             Assert.StartsWith("Could not download DAT file.", Messages.Single)
             Assert.Contains("ftp> get CUSTOMER.INI", File.ReadAllText(strImportLog))
+
+            'a local copy is kept beside the file, also when a folder name holds a dot
+            File.WriteAllText(objSettings.strLocalImportPath & "\CUSTS.DAT", "old")
+            DownloadViaFTP("ftp://127.0.0.1/QDLS/CALRODORExp/OUT/", objSettings.strLocalImportPath & "\CUSTS.DAT", "CUSTS.DAT", "")
+            Assert.Equal("old", File.ReadAllText(objSettings.strLocalImportPath & "\CUSTS.CDAT"))
         Finally
             Environment.SetEnvironmentVariable("FTP_PORT", Nothing)
         End Try
