@@ -278,7 +278,7 @@ Public Class clsPDFReport
     Public Function PrintFooter() As Boolean
         Try
             Dim rc As RectangleF = objDoc.PageRectangle
-            rc.Y = rc.Bottom
+            rc.Y = rc.Bottom - objDoc.MeasureString(strFooterPageOf, CType(mobjFontFooter, Font), rc.Width).Height
             If blnFooterPageOf Then
                 RenderParagraph(strFooterPageOf, mobjFontFooter, rc, rc)
             End If
@@ -311,14 +311,19 @@ Public Class clsPDFReport
             ' The bitmap is 2 * 72 = 144 pixels wide and 72 high.
             Dim minimumwidth As Integer = CInt(scale * px)
             Dim height As Integer = CInt(minimumwidth / 2)
-            Dim bmp As Bitmap = New Bitmap(minimumwidth, height)
-            Dim g As Graphics = Graphics.FromImage(bmp)
+            Using bmp As Bitmap = New Bitmap(minimumwidth, height)
+            Using g As Graphics = Graphics.FromImage(bmp)
 
             ' A new Bitmap starts fully transparent, so it is painted white before the bars are
             ' drawn.
-            g.FillRectangle(New SolidBrush(Color.White), offset, offset, minimumwidth, height)
-            Dim pen As Pen = New Pen(Color.Black, 1)
-            Call Create3of9barcode(pstrQty, g, minimumwidth, height)
+            Using whiteBrush As SolidBrush = New SolidBrush(Color.White)
+                g.FillRectangle(whiteBrush, offset, offset, minimumwidth, height)
+            End Using
+            Using pen As Pen = New Pen(Color.Black, 1)
+                mstrError = ""
+                Call Create3of9barcode(pstrQty, g, minimumwidth, height)
+            End Using
+            If mstrError.Length > 0 Then Return ""
 
             ' This time-of-day suffix, digits only, is used only if the first save throws. It
             ' replaces the exact lowercase ".gif"; otherwise the retry writes the same name.
@@ -331,14 +336,14 @@ Public Class clsPDFReport
                 pstrFilename = pstrFilename.Replace(".gif", gif & ".gif")
                 bmp.Save(pstrFilename, System.Drawing.Imaging.ImageFormat.Gif)
             End Try
-            g.Dispose()
-            bmp.Dispose()
+            End Using
+            End Using
             Return pstrFilename
         Catch ex As Exception
-
+            mstrError = ex.Message
         End Try
-        ' On any failure the requested path is still returned, so the file may not exist.
-        Return pstrFilename
+        ' On any failure an empty path is returned and strError holds the message.
+        Return ""
     End Function
 
     ''' <summary>
@@ -366,9 +371,12 @@ Public Class clsPDFReport
             strQty = pstrQty
 
             For intx = 1 To Len(strQty)
-                ' The check runs before UCase, so lowercase letters also stop the method with
-                ' nothing drawn.
-                If InStr(1, strChar, Mid(strQty, intx, 1)) = 0 Then Exit Sub
+                ' Lowercase letters are accepted; any other character outside the set stops the
+                ' method with nothing drawn and sets strError.
+                If InStr(1, strChar, UCase(Mid(strQty, intx, 1))) = 0 Then
+                    mstrError = "Create3of9barcode: invalid character " & Mid(strQty, intx, 1)
+                    Exit Sub
+                End If
             Next intx
 
             'Make sure there are asterisks at both ends
@@ -409,6 +417,7 @@ Public Class clsPDFReport
                 Catch
                 End Try
             Next intx
+            pen.Dispose()
         Catch ex As Exception
             mstrError = ex.Message
         End Try
@@ -420,8 +429,8 @@ Public Class clsPDFReport
     Private msngLogoH As Single = 20
     Public Function PrintGraphicFromFile(ByVal pstrFile As String, ByVal psngX As Single, ByVal psngY As Single, ByVal psngW As Single, ByVal psngH As Single)
         Try
-            ' The image is scaled into a fixed 20 x 20 box at (psngX + 10, psngY + 90).
-            Dim rc As RectangleF = New RectangleF(psngX + msngLogoX, psngY + msngLogoY, msngLogoW, msngLogoH)
+            ' The image is scaled into the requested psngW x psngH box at (psngX, psngY).
+            Dim rc As RectangleF = New RectangleF(psngX, psngY, psngW, psngH)
             Dim bmp As Image = Image.FromFile(pstrFile)
             objDoc.DrawImage(bmp, rc, ContentAlignment.MiddleCenter, ImageSizeModeEnum.Scale)
             Return True
