@@ -224,7 +224,7 @@ Public Class clsDOOrderSheets
         End Try
         Try
             'Purpose: read the directory and load the files into a table
-            InternalLoadSheetsFromFile(mstrPath)
+            If InternalLoadSheetsFromFile(mstrPath) = False Then Throw New Exception(mstrError)
         Catch ex As Exception
             mstrError = "Error: InternalLoadSheets - problem with file. " & ex.Message
             Return False
@@ -324,6 +324,7 @@ Public Class clsDOOrderSheets
 
 
         Catch ex As Exception
+            mstrError = ex.Message
             LoadSheet = New clsDOOrderSheet
         End Try
 
@@ -413,7 +414,7 @@ Public Class clsDOOrderSheet
         End Try
         Try
             'Purpose: read the sheet file and load it into a table
-            InternalLoadSheetsFromFile(strPathFile)
+            If InternalLoadSheetsFromFile(strPathFile) = False Then Throw New Exception(mstrError)
         Catch ex As Exception
             mstrError = "Error: InternalLoadSheets - problem with file. " & ex.Message
             Return False
@@ -425,12 +426,12 @@ Public Class clsDOOrderSheet
 
 
     Private Function InternalLoadSheetsFromFile(ByVal pstrPathFile As String) As Boolean
+        Dim srFile As StreamReader = Nothing
         Try
             'Read the header line to define the columns we need (and order)
             Dim lngStartPos As Long
             Dim strData As String
 
-            Dim srFile As StreamReader
             srFile = New StreamReader(pstrPathFile)
             lngStartPos = 0
 
@@ -480,6 +481,8 @@ Public Class clsDOOrderSheet
         Catch ex As Exception
             mstrError = ex.Message
             Return False
+        Finally
+            If srFile IsNot Nothing Then srFile.Close()
         End Try
 
     End Function
@@ -487,7 +490,7 @@ Public Class clsDOOrderSheet
     Public Function Save(ByVal pdt As DataTable) As Boolean
         'Purpose: Write the sheet to a CSV file
         Try
-            WriteToFileCSV(strName, pdt)
+            If WriteToFileCSV(strName, pdt) = False Then Throw New Exception(mstrError)
 
             Save = True
         Catch ex As Exception
@@ -500,9 +503,9 @@ Public Class clsDOOrderSheet
         Try
 
             'Make sure the output folder exists. Make sure a fresh file can be written out.
-            Dim pstrFolder As String = objSettings.strOrderSheetPath
-            ' The folder always comes from objSettings.strOrderSheetPath, not from strPath, so a
-            ' sheet loaded from another strPath is saved into the settings folder.
+            Dim pstrFolder As String = mstrPath
+            ' The folder comes from strPath, so a sheet is saved back into the folder it was
+            ' loaded from.
             Dim pstrFullFile As String = pstrFolder & "\" & pstrFile
             If Not Directory.Exists(pstrFolder) Then Directory.CreateDirectory(pstrFolder)
             ' The old file is deleted before the new one is written, so if writing fails partway
@@ -548,9 +551,11 @@ Public Class clsDOOrderSheet
             Next
         Catch ex As Exception
             mstrError = ex.Message
+            Throw
+        Finally
+            ' Close runs in Finally, so the file is closed even when writing a row fails.
+            writer.Close()
         End Try
-        ' Close runs after the catch, so the file is closed even when writing a row fails.
-        writer.Close()
 
     End Sub
 

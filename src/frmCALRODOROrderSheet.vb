@@ -156,7 +156,7 @@ Public Class frmCALRODOROrderSheet
             dgOS.CommitEdit(DataGridViewDataErrorContexts.Commit)
             blResult = mobjSheet.Save(mobjSheet.dtSheet)
             If Not blResult Then
-                Throw New Exception(objSettings.strError)
+                Throw New Exception(mobjSheet.strError)
             End If
 
             mstrMessage = "Saved order sheet. "
