@@ -62,6 +62,7 @@ Public Class clsTelxon
             Catch ex As Exception
                 mstrError = ex.Message
             End Try
+            _bPortOpened = mobjserialport.IsOpen
             mstrdata = ""
             pstrMessage += "Opening the com port." & mstrCarrot
             mobjserialport.PortName = "COM" & plngPort.ToString
@@ -195,7 +196,7 @@ Public Class clsTelxon
             End Select
 
             ' The flags below change only if Open succeeds. If it throws, the message gets the
-            ' exception text and _bPortOpened keeps its previous value.
+            ' exception text and _bPortOpened keeps the value set after the close above.
             mobjserialport.Open()
             _bPortOpened = True
             ' Each new session waits again for the "#" start marker before it keeps any data.
@@ -265,10 +266,11 @@ Public Class clsTelxon
                             mblnDataTransmitted = True
                         End If
                         ' A chunk containing "!" is appended in full, even if no "#" has been
-                        ' seen, and then the port is closed.
+                        ' seen, and then the port is closed and reading ends.
                         If str.IndexOf("!") >= 0 Then
                             pstrMessage += str
                             Me.CloseCom(pstrMessage)
+                            Exit Do
                         Else
                             If mblnDataTransmitted = True Then
                                 pstrMessage += str
@@ -280,6 +282,7 @@ Public Class clsTelxon
             'should do this per character but it is still to slow.
         Catch ex As Exception
             'If we get a bad request, it is best to catch the error and keep going
+            pstrMessage += ex.Message & mstrCarrot
         End Try
     End Sub
 End Class

@@ -144,6 +144,7 @@ Public Class DeviceTests
             Dim strListed As String = Listed(frm.lbxCommMessages)
             Assert.Contains("COM7 Opened on ", strListed)
             Assert.Contains(vbLf & "#W01" & vbLf & "H22" & vbLf & "I33" & vbLf & "!Closing down the com port...", strListed)
+            Assert.DoesNotContain("not open", strListed)
         End Using
     End Sub
 
