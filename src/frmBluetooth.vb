@@ -17,6 +17,10 @@ Public Class frmBluetooth
             lbxCommMessages.Items.Add("Form load error: " & ex.Message)
         End Try
     End Sub
+
+    Private Sub frmBluetooth_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        mserialPort.Dispose()
+    End Sub
     ''' <summary>
     ''' With no ports it logs that and returns, leaving nothing selected.
     ''' </summary>
@@ -51,7 +55,7 @@ Public Class frmBluetooth
     Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
         Try
             Connect()
-            lbxCommMessages.Items.Add("Connected to port " & mstrPortName)
+            lbxCommMessages.Items.Add(If(mserialPort.IsOpen, "Connected to port ", "Not connected to port ") & mstrPortName)
             ' Refreshes the list so ports added or removed since load appear, then reselects the
             ' remembered port.
             PopulateSerialPorts()
@@ -106,14 +110,17 @@ Public Class frmBluetooth
             Dim strRxData As String = mserialPort.ReadExisting
             ReceiveSerialData(strRxData)
         Catch ex As Exception
-            lbxCommMessages.Items.Add("error: mserialPort_DataReceived: " & ex.Message)
+            ReceiveSerialData("error: mserialPort_DataReceived: " & ex.Message)
         End Try
 
     End Sub
 
     Public Sub ReceiveSerialData(ByVal msg As String)
         Try
-            System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
+            If lbxCommMessages.InvokeRequired Then
+                lbxCommMessages.BeginInvoke(New Action(Of String)(AddressOf ReceiveSerialData), msg)
+                Exit Sub
+            End If
             lbxCommMessages.Items.Add(msg)
         Catch ex As Exception
             lbxCommMessages.Items.Add("error: ReceiveSerialData: " & ex.Message)
@@ -130,17 +137,17 @@ Public Class frmBluetooth
 
     Private Sub mserialPort_ErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs) Handles mserialPort.ErrorReceived
         Try
-            lbxCommMessages.Items.Add("mserialPort_ErrorReceived")
+            ReceiveSerialData("mserialPort_ErrorReceived")
         Catch ex As Exception
-            lbxCommMessages.Items.Add("mserialPort_ErrorReceived " & ex.Message)
+            ReceiveSerialData("mserialPort_ErrorReceived " & ex.Message)
         End Try
     End Sub
 
     Private Sub mserialPort_PinChanged(ByVal sender As Object, ByVal e As System.IO.Ports.SerialPinChangedEventArgs) Handles mserialPort.PinChanged
         Try
-            lbxCommMessages.Items.Add("mserialPort_PinChanged")
+            ReceiveSerialData("mserialPort_PinChanged")
         Catch ex As Exception
-            lbxCommMessages.Items.Add("mserialPort_PinChanged " & ex.Message)
+            ReceiveSerialData("mserialPort_PinChanged " & ex.Message)
         End Try
     End Sub
 
