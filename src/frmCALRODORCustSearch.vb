@@ -35,9 +35,9 @@ Public Class frmCALRODORCustSearch
     End Enum
 
     ''' <summary>
-    ''' Shows the form modally and returns only after it closes. The caller sees the selection only
-    ''' through the object it passed, because mobjSelCustomer is a copy of that reference. If
-    ''' Nothing is passed, the customer built on double-click stays in this form.
+    ''' Shows the form modally and returns only after it closes. The caller sees the selection
+    ''' through pobjSelCustomer, which receives mobjSelCustomer when the form closes. If Nothing is
+    ''' passed, the customer built on double-click is returned there.
     ''' </summary>
     Public Sub Dialog_Load(pobjCustomers As clsCALRODORCustomers, ByRef pobjSelCustomer As clsCALRODORCustomer)
         Try
@@ -62,6 +62,7 @@ Public Class frmCALRODORCustSearch
             If LoadCustomers() = False Then Throw New Exception(mstrError)
 
             Me.ShowDialog()
+            pobjSelCustomer = mobjSelCustomer
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -139,7 +140,7 @@ Public Class frmCALRODORCustSearch
             ' A record is kept only if every non-blank box matches. Each match is a
             ' case-insensitive prefix test on the trimmed input, so "SMI" keeps "Smith Supply" but
             ' not "Jo Smith".
-            For intCount = 0 To mobjCustomers.Count
+            For intCount = 1 To mobjCustomers.Count
 
                 strCustomerValue = txtCustNo.Text.Trim
                 If strCustomerValue.Length > 0 Then
@@ -434,6 +435,7 @@ Public Class frmCALRODORCustSearch
             Cursor = Cursors.Arrow
             Return True
         Catch ex As Exception
+            Cursor = Cursors.Arrow
             mstrError = ex.Message
             strMessage(mstrError, 1)
             Return False
