@@ -281,7 +281,7 @@ Public Class frmCALRODORItemSearch
             strMessage("Enter search criteria and click Find.  Double-Click to select a Item.")
             Me.btnFind.Cursor = Cursors.WaitCursor
 
-            FilterItems()
+            If Not FilterItems() Then Throw New Exception(mstrError)
             If Not RefreshGrid() Then Throw New Exception(mstrError)
             txtItem.Text = ""
             txtItemNo.Text = ""
@@ -403,7 +403,7 @@ Public Class frmCALRODORItemSearch
 
             End If
 
-            mobjItems.Filter(strFilter)
+            If Not mobjItems.Filter(strFilter) Then Throw New Exception(mobjItems.strError)
 
             Return True
         Catch ex As Exception
