@@ -303,7 +303,7 @@ Public Class frmCALRODORModeSettings
         Try
             mblnChanged = True
             'make file revision visible
-            blnOrderTypesChanged = True
+            If Not mblnInitialLoad Then blnOrderTypesChanged = True
         Catch ex As Exception
             mstrError = ex.Message
         End Try
@@ -312,7 +312,7 @@ Public Class frmCALRODORModeSettings
         Try
             mblnChanged = True
             'make file revision visible
-            blnOrderTypesChanged = True
+            If Not mblnInitialLoad Then blnOrderTypesChanged = True
         Catch ex As Exception
             mstrError = ex.Message
         End Try
@@ -322,7 +322,7 @@ Public Class frmCALRODORModeSettings
         Try
             mblnChanged = True
             'make file revision visible
-            blnOrderTypesChanged = True
+            If Not mblnInitialLoad Then blnOrderTypesChanged = True
         Catch ex As Exception
             mstrError = ex.Message
         End Try
@@ -332,7 +332,7 @@ Public Class frmCALRODORModeSettings
         Try
             mblnChanged = True
             'make file revision visible
-            blnOrderTypesChanged = True
+            If Not mblnInitialLoad Then blnOrderTypesChanged = True
         Catch ex As Exception
             mstrError = ex.Message
         End Try
