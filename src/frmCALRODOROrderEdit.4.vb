@@ -135,8 +135,8 @@ Partial Public Class frmCALRODOROrderEdit
     End Sub
 
     ''' <summary>
-    ''' Returns True for every device return code, including 1 and 2, and reports them only as
-    ''' status text. It returns False only when an exception is thrown.
+    ''' Returns True only when the device returns 0. Any other return code, or an exception,
+    ''' is reported as an error and returns False.
     ''' </summary>
     Private Function Clear() As Boolean
 
@@ -157,11 +157,11 @@ Partial Public Class frmCALRODOROrderEdit
                 Case 0
                     strMessage("Data clear successfully!", 0)
                 Case 1
-                    strMessage("Could not initialize the device at comm port " & lngComPort, 0)
+                    Throw New Exception("Could not initialize the device at comm port " & lngComPort)
                 Case 2
-                    strMessage("Could not clear the data on the device at comm port " & lngComPort, 0)
+                    Throw New Exception("Could not clear the data on the device at comm port " & lngComPort)
                 Case Else
-                    strMessage("Could not clear the data on the device at comm port " & lngComPort, 0)
+                    Throw New Exception("Could not clear the data on the device at comm port " & lngComPort)
             End Select
 
             Return True

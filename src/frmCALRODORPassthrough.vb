@@ -905,8 +905,8 @@ Public Class frmCALRODORPassthrough
     End Function
 #Region "Scanner-Clear"
     ''' <summary>
-    ''' The ProcessReturnCode result is not checked, so this returns True for any device code. Only
-    ''' an exception returns False.
+    ''' Returns True only when the device returns 0. Any other return code, or an exception,
+    ''' is reported as an error and returns False.
     ''' </summary>
     Private Function Clear() As Boolean
         Dim lngCommPort As Long
@@ -920,11 +920,11 @@ Public Class frmCALRODORPassthrough
                 Case 0
                     strMessage("Data clear successfully!")
                 Case 1
-                    strMessage("Could not initialize the device at comm port " & CStr(lngCommPort))
+                    Throw New Exception("Could not initialize the device at comm port " & CStr(lngCommPort))
                 Case 2
-                    strMessage("Could not clear the data on the device at comm port " & CStr(lngCommPort))
+                    Throw New Exception("Could not clear the data on the device at comm port " & CStr(lngCommPort))
                 Case Else
-                    strMessage("Could not clear the data on the device at comm port " & CStr(lngCommPort))
+                    Throw New Exception("Could not clear the data on the device at comm port " & CStr(lngCommPort))
             End Select
             ProcessReturnCode("C", lngRCode)
             Return True
