@@ -718,6 +718,7 @@ Partial Public Class frmCALRODOROrderEdit
             Return True
 
         Catch ex As Exception
+            btnSave.Cursor = Cursors.Arrow
             mstrError = ex.Message
             strMessage(mstrError, 1)
             Return False
@@ -785,6 +786,7 @@ Partial Public Class frmCALRODOROrderEdit
             Return True
 
         Catch ex As Exception
+            btnSave.Cursor = Cursors.Arrow
             mstrError = ex.Message
             strMessage(mstrError, 1)
             Return False
