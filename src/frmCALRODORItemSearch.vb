@@ -145,7 +145,7 @@ Public Class frmCALRODORItemSearch
                 Case Chr(8)     'backspace
                     Exit Sub
                 Case Chr(48) To Chr(57) 'numbers
-                    If strData.Length >= intMax Then
+                    If strData.Length - txtItemNo.SelectionLength >= intMax Then
                         Beep()
                         e.Handled = True
                         strMessage(strBeep & " cannot be greater than " & intMax.ToString & " digits.") 'black color
@@ -193,7 +193,7 @@ Public Class frmCALRODORItemSearch
                 Case Chr(8)     'backspace
                     Exit Sub
                 Case "A"c, "D"c, "I"c, " "c
-                    If strData.Length >= intMax Then
+                    If strData.Length - txtStatus.SelectionLength >= intMax Then
                         Beep()
                         e.Handled = True
                         strMessage(strBeep & " cannot be greater than " & intMax.ToString & " character.") 'black color
@@ -242,7 +242,7 @@ Public Class frmCALRODORItemSearch
                 Case Chr(8)     'backspace
                     Exit Sub
                 Case Chr(48) To Chr(57) 'numbers
-                    If strData.Length >= intMax Then
+                    If strData.Length - txtUPC.SelectionLength >= intMax Then
                         Beep()
                         e.Handled = True
                         strMessage(strBeep & " cannot be greater than " & intMax.ToString & " digits.") 'black color

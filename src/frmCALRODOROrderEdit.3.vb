@@ -418,7 +418,7 @@ Partial Public Class frmCALRODOROrderEdit
                 Case ChrW(Keys.Back)
                 Case ChrW(Keys.D0), ChrW(Keys.D1), ChrW(Keys.D2), ChrW(Keys.D3), ChrW(Keys.D4), ChrW(Keys.D5), ChrW(Keys.D6), _
                       ChrW(Keys.D7), ChrW(Keys.D8), ChrW(Keys.D9)
-                    If strValue.Length >= intMax Then
+                    If strValue.Length - txtItemNo.SelectionLength >= intMax Then
                         PlayBeep()
                         e.Handled = True
                         strMessage(strField & " cannot be greater than " & intMax.ToString & " numbers.", 0)
@@ -600,7 +600,7 @@ Partial Public Class frmCALRODOROrderEdit
                 Case ChrW(Keys.Back)
                 Case ChrW(Keys.D0), ChrW(Keys.D1), ChrW(Keys.D2), ChrW(Keys.D3), ChrW(Keys.D4), ChrW(Keys.D5), ChrW(Keys.D6), _
                       ChrW(Keys.D7), ChrW(Keys.D8), ChrW(Keys.D9)
-                    If strValue.Length >= intMax Then
+                    If strValue.Length - txtQty.SelectionLength >= intMax Then
                         PlayBeep()
                         e.Handled = True
                         strMessage(strField & " cannot be greater than " & intMax.ToString & " numbers.", 0)

@@ -36,10 +36,20 @@ Public Class frmCALRODOROrderLine
                 Throw New Exception(mstrError)
             End If
 
+            Dim strOrigQty As String = mobjItem.strQty
+            Dim strOrigUnit As String = mobjItem.strUnit
+            Dim strOrigPrice As String = mobjItem.strPrice
+            Dim strOrigCR As String = mobjItem.strCR
+
             Me.ShowDialog()
 
             If mblnSAved = True Then
                 pobjItem = mobjItem
+            Else
+                mobjItem.strQty = strOrigQty
+                mobjItem.strUnit = strOrigUnit
+                mobjItem.strPrice = strOrigPrice
+                mobjItem.strCR = strOrigCR
             End If
 
         Catch ex As Exception
@@ -220,7 +230,7 @@ Found:
                 Case ChrW(Keys.Back)
                     Exit Sub
                 Case "0" To "9"
-                    If strText.Length >= intLen Then
+                    If strText.Length - txtQty.SelectionLength >= intLen Then
                         Beep()
                         e.Handled = True
                         strMessage(strTitle & " cannot be greater than " & intLen.ToString & " digits.")
@@ -306,7 +316,7 @@ Found:
                 Case ChrW(Keys.Back)
                     Exit Sub
                 Case "0" To "9"
-                    If strText.Length >= intLen Then
+                    If strText.Length - txtPrice.SelectionLength >= intLen Then
                         Beep()
                         e.Handled = True
                         strMessage(mstrTITLE & " cannot be greater than " & intLen.ToString & " digits.")
@@ -357,7 +367,7 @@ Found:
     Private Sub txtPrice_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPrice.Validated
         Try
             lblMessage.Text = ""
-            mobjItem.strPrice = txtPrice.Text
+            If objSettings.blnAllowPriceChg Then mobjItem.strPrice = txtPrice.Text
         Catch ex As Exception
             mstrError = ex.Message
             lblMessage.Text = mstrError
@@ -376,7 +386,8 @@ Found:
 
     ''' <summary>
     ''' btnCancel has CausesValidation off, so clicking it does not run the Validated handler of the
-    ''' focused field. Fields already left have still been written to mobjItem.
+    ''' focused field. Fields already left have been written to mobjItem, and Dialog_Load puts their
+    ''' original values back when the dialog is not saved.
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Try
@@ -391,6 +402,13 @@ Found:
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
+            If Val(txtQty.Text.Trim) = 0 Then
+                Beep()
+                strMessage("Invalid quantity")
+                txtQty.Focus()
+                txtQty.SelectAll()
+                Exit Sub
+            End If
             PerformSave()
         Catch ex As Exception
             Me.Cursor = Cursors.Arrow
@@ -412,7 +430,7 @@ Found:
             ' Val reads the leading digits of the "n-UM" entry, so "2-CS" stores 2 and "None"
             ' stores 0.
             mobjItem.strUnit = Val(cboUnit.Text)
-            mobjItem.strPrice = txtPrice.Text
+            If objSettings.blnAllowPriceChg Then mobjItem.strPrice = txtPrice.Text
             mobjItem.strCR = txtCR.Text.Trim
             Me.Cursor = Cursors.Arrow
             Me.Close()

@@ -442,7 +442,7 @@ Public Class frmCALRODORSettings
                 Case Microsoft.VisualBasic.ChrW(Keys.Back)
                     'can clear
                 Case Microsoft.VisualBasic.Chr(48) To Microsoft.VisualBasic.Chr(57) '0-9
-                    If strStr.Length >= intLen Then
+                    If strStr.Length - txtCustNo.SelectionLength >= intLen Then
                         ' "000000" is the unset marker that LoadUI normally blanks out. The user
                         ' is told to delete it rather than append to it.
                         If strStr = "000000" Then
@@ -503,7 +503,7 @@ Public Class frmCALRODORSettings
                 Case Else
                     ' Any character counts here, unlike the digits-only customer box. Only the
                     ' 6-character limit applies.
-                    If strStr.Length >= intLen Then
+                    If strStr.Length - txtSRNo.SelectionLength >= intLen Then
                         'cannot change
                         Beep()
                         e.Handled = True

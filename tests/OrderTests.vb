@@ -156,6 +156,28 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub LineDialogKeepsThePriceWhenPriceChangesAreOff()
+        Dim st = Start()
+        objSettings.blnAllowPriceChg = True
+        Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
+            Sub(f)
+                f.cboCustomer.SelectedIndex = 0
+                Line(f, "1234", "5")
+                Run(Of frmCALRODOROrderLine)(Sub() LineMenu(f, f.EditToolStripMenuItem), Sub(d)
+                                                                                          d.txtPrice.Text = "12500"
+                                                                                          d.btnSave.PerformClick()
+                                                                                      End Sub)
+                objSettings.blnAllowPriceChg = False
+                Run(Of frmCALRODOROrderLine)(Sub() LineMenu(f, f.EditToolStripMenuItem), Sub(d)
+                                                                                          d.txtQty.Text = "9"
+                                                                                          d.btnSave.PerformClick()
+                                                                                      End Sub)
+                Assert.Contains("I001234       009+ 0012500", OrdText(Orders(objSettings.strLocalExportPath).Single))
+                f.btnSave.PerformClick()
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CustomerComesFromTheModesListATypedNumberOrTheSearch()
         Dim st = Start()
         Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
