@@ -44,7 +44,8 @@ Public Class frmCALRODOROrderView
       Me.ShowDialog()
     Catch ex As Exception
       mstrError = ex.Message
-      lblMessage.Text = mstrError
+      strMessage(mstrError, 1)
+      MessageBox.Show(mstrError, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
   End Sub
   Private Function LoadUI() As Boolean
