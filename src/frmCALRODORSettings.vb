@@ -333,10 +333,9 @@ Public Class frmCALRODORSettings
                 strSSO = objSettings.strHostFTPSite.Split(New Char() {CChar(":")})
                 ' The length of the part before the first colon picks a preset host, credentials
                 ' and local paths. For example, "ABCDEFGHI:xyz" selects the 9-character branch
-                ' with username ABCDEFGHI. A plain 9- or 7-character host such as "ftp.a.com" also
-                ' matches. With no colon, strSSO(1) throws after the host and username are set,
-                ' and the inner Catch skips the rest of that branch.
-                If strSSO(0).Trim().Length = 9 Then
+                ' with username ABCDEFGHI. A plain host with no colon, such as "ftp.a.com",
+                ' matches neither branch and is kept as typed.
+                If strSSO.Length > 1 AndAlso strSSO(0).Trim().Length = 9 Then
                     'Hack for distributors that don't have their own login
                     objSettings.strHostFTPSite = "ftp.alpha.example"
                     objSettings.strHostCALRODORFolder = "/SLExpress"
@@ -347,7 +346,7 @@ Public Class frmCALRODORSettings
                     objSettings.strLocalSavePath = "C:\SL\SavedOrders"
                     'This is private
                     objSettings.SaveHostConnectSettings()
-                ElseIf strSSO(0).Trim().Length = 7 Then
+                ElseIf strSSO.Length > 1 AndAlso strSSO(0).Trim().Length = 7 Then
                     'Hack for distributors that don't have their own login
                     objSettings.strHostFTPSite = "ftp.beta.example"
                     objSettings.strHostUsername = strSSO(0).Trim()

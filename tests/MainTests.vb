@@ -84,9 +84,7 @@ Public Class MainTests
     Private Shared Sub TestActivateInitialize(ByVal frm As frmCALRODORSettings)
         File.WriteAllText(Host("Devices/SSLS042A.DAT"), "Device Code Data File" & vbCrLf)
         File.WriteAllText(Host("Devices/SSLS042A.INI"), "[H" & vbCrLf & "AutoCnn^True" & vbCrLf)
-        ' A host name of 7 or 9 characters is taken for a distributor login (SaveUI), so the
-        ' local host is written with 10.
-        frm.txtFTPSite.Text = "127.0.00.1"
+        frm.txtFTPSite.Text = "127.0.0.1"
         frm.txtCustNo.Text = ""
         frm.txtSRNo.Text = "SLS042"
         frm.cboDevice.SelectedIndex = 1
@@ -106,7 +104,7 @@ Public Class MainTests
     Private Shared Sub AssertSaved()
         Assert.Empty(Messages)
         gobjSettings = Nothing
-        Assert.Equal("127.0.00.1", objSettings.strHostFTPSite)
+        Assert.Equal("127.0.0.1", objSettings.strHostFTPSite)
         Assert.Equal("SLS042", objSettings.strSlsmnNo)
         Assert.Equal("A", objSettings.strDeviceCode)
         Assert.True(objSettings.blnTestCnnOnStart)
