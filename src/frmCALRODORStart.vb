@@ -937,6 +937,7 @@ Public Class frmCALRODORStart
     Private Sub btnTestCnn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestCnn.Click
 
         ' Check to make sure we can connect to the host site.
+        Dim blnShown As Boolean = False
         Try
 
             strMessage("")
@@ -948,6 +949,8 @@ Public Class frmCALRODORStart
             ' Call the function to test and update the connection.
 
             If Not RefreshCnn() Then
+                ' RefreshCnn has already shown the failure in a message box.
+                blnShown = True
                 Throw New Exception(objSettings.strError)
             End If
 
@@ -961,7 +964,7 @@ Public Class frmCALRODORStart
             strMessage("Connection could not be established. " & mstrError)
 
             objEvents.WriteToLog(500, "Start - TestCnn : " & mstrError)
-            strMessageBox(mstrError, 1)
+            If Not blnShown Then strMessageBox(mstrError, 1)
         Finally
             btnTestCnn.Cursor = System.Windows.Forms.Cursors.Arrow
         End Try

@@ -151,11 +151,16 @@ Public Class frmCALRODORSummary
     End Function
 
     Private Sub btnTestCnn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestCnn.Click
+        Dim blnShown As Boolean = False
         Try
             strMessage("")
             btnTestCnn.Cursor = System.Windows.Forms.Cursors.WaitCursor
             ' The failure reason comes from objSettings.strError, which is set by the test.
-            If RefreshCnn() = False Then Throw New Exception(objSettings.strError)
+            If RefreshCnn() = False Then
+                ' RefreshCnn has already shown the failure in a message box.
+                blnShown = True
+                Throw New Exception(objSettings.strError)
+            End If
             strMessage("Connection established.")
 
         Catch ex As Exception
@@ -165,7 +170,7 @@ Public Class frmCALRODORSummary
             mstrError = ex.Message
             strMessage("Connection could not be established. " & mstrError)
             objEvents.WriteToLog(500, "Summary - TestCnn : " & mstrError)
-            strMessageBox(mstrError, 1)
+            If Not blnShown Then strMessageBox(mstrError, 1)
         Finally
 
             ' The cursor is restored whether the test passed or failed.

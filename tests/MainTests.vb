@@ -359,7 +359,7 @@ Public Class MainTests
         Start.btnTestCnn.PerformClick()
         Assert.True(Start.picCnnOffline.Visible)
         Assert.False(Start.picCnnOnline.Visible)
-        Assert.Contains("not licensed", Messages(0))
+        Assert.Contains("not licensed", Messages.Single)
     End Sub
 
     <Fact>
