@@ -113,8 +113,9 @@ Public Class frmDACmain
             If AlreadyRunning() = True Then
                 MessageBox.Show("" & gstrAppName & " is already running.", "Already Running", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 objEvents.WriteToLog(400, "" & gstrAppName & " is already running, only one instance can be started at a time. ")
-                ' Close only requests the form to close; the rest of this Load handler still runs.
+                ' Close only requests the form to close, so the rest of this Load handler is skipped.
                 Me.Close()
+                Exit Sub
             End If
             Try
                 objSettings.blnAdminMode = False
@@ -139,7 +140,7 @@ Public Class frmDACmain
                 mstrError = Exc.Message
                 objEvents.WriteToLog(400, "Main : Problem loading menu: " & mstrError)
             End Try
-            ' If any folder cannot be created the error is swallowed, the folders after it are not
+            ' If any folder cannot be created the error is logged, the folders after it are not
             ' attempted, and startup carries on.
             Try
                 If Not System.IO.Directory.Exists(objSettings.strCALRODORPath) Then
@@ -155,6 +156,9 @@ Public Class frmDACmain
                     System.IO.Directory.CreateDirectory(objSettings.strCALRODORPath & "\SavedOrders")
                 End If
             Catch Exc As Exception
+                mstrError = Exc.Message
+                objEvents.WriteToLog(400, "Main : Problem creating data folders : " & mstrError)
+                lblMessage.Text = mstrError
             End Try
             Try
                 ' Deletes files in the export path whose extension starts with a digit from 1 to
@@ -170,8 +174,8 @@ Public Class frmDACmain
                 RecursiveDelete(objSettings.strLocalExportPath, "*.9*")
                 RecursiveDelete(objSettings.strLocalExportPath, "*.gif")
             Catch Exc As Exception
-                ' mstrError is not set in this Catch, so the logged text is whatever the last
-                ' error was.
+                ' mstrError is set in this Catch, so the logged text is the deletion error.
+                mstrError = Exc.Message
                 objEvents.WriteToLog(400, "Main : Problem deleting files in export path : " & mstrError)
             End Try
             ' The summary is shown last, after the working folders exist and old export files are
