@@ -168,7 +168,6 @@ Module modDACglobals
                 pcbo.Items.Add(mstrScanTypes.Split(",")(intIter))
             Next
             pcbo.SelectedIndex = 0
-            gblnOrderTypesChanged = False
             Return True
         Catch e As Exception
             gstrError = e.Message
