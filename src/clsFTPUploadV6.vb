@@ -250,8 +250,7 @@ ErrHandler:
 		hFind = FtpFindFirstFile(hConnectHandel, SearchSpec, WFD, &H80000000, 0)
 		
 		If hFind Then
-			' cFileName is padded with Chr(0), so it is cut at the first one.
-			sRetFileName = Mid(WFD.cFileName, 1, InStr(1, WFD.cFileName, Chr(0)) - 1)
+			sRetFileName = WFD.cFileName
 			FindFile = True
 		Else
 			iErrorCode = Err.LastDllError

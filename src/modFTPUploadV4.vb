@@ -1,3 +1,5 @@
+Imports System.Runtime.InteropServices
+
 ''' <summary>
 ''' WinINet FTP declarations and readable text for WinINet error codes.
 ''' </summary>
@@ -38,22 +40,22 @@ Module modFTPUploadV4
     ''' The "A" aliases are the ANSI entry points. Declare marshals strings as ANSI by default,
     ''' which matches them.
     ''' </summary>
-    Public Declare Function FtpFindFirstFile Lib "wininet.dll" Alias "FtpFindFirstFileA" (ByVal hFtpSession As Long, ByVal lpszSearchFile As String, lpFindFileData As WIN32_FIND_DATA, ByVal dwFlags As Long, ByVal dwContent As Long) As Long
-    Public Declare Function InternetOpen Lib "wininet.dll" Alias "InternetOpenA" (ByVal sAgent As String, ByVal lAccessType As Long, ByVal sProxyName As String, ByVal sProxyBypass As String, ByVal lFlags As Long) As Long
-    Public Declare Function InternetCloseHandle Lib "wininet.dll" (ByVal hInet As Long) As Integer
-    Public Declare Function InternetConnect Lib "wininet.dll" Alias "InternetConnectA" (ByVal hInternetSession As Long, ByVal sServerName As String, ByVal nServerPort As Integer, ByVal sUserName As String, ByVal sPassWord As String, ByVal lService As Long, ByVal lFlags As Long, ByVal lContext As Long) As Long
-    Public Declare Function FtpRenameFile Lib "wininet.dll" Alias "FtpRenameFileA" (ByVal hFtpSession As Long, ByVal sExisitingName As String, ByVal sNewName As String) As Boolean
-    Public Declare Function FtpGetFile Lib "wininet.dll" Alias "FtpGetFileA" (ByVal hFtpSession As Long, ByVal lpszRemoteFile As String, ByVal lpszNewFile As String, ByVal fFailIfExists As Boolean, ByVal dwFlagsAndAttributes As Long, ByVal dwFlags As Long, ByVal dwContext As Long) As Boolean
-    Public Declare Function FtpPutFile Lib "wininet.dll" Alias "FtpPutFileA" (ByVal hFtpSession As Long, ByVal lpszLocalFile As String, ByVal lpszRemoteFile As String, ByVal dwFlags As Long, ByVal dwContext As Long) As Boolean
-    Public Declare Function FtpCreateDirectory Lib "wininet.dll" Alias "FtpCreateDirectoryA" (ByVal hFtpSession As Long, ByVal lpszDirectory As String) As Boolean
-    Public Declare Function FtpDeleteFile Lib "wininet.dll" Alias "FtpDeleteFileA" (ByVal hFtpSession As Long, ByVal lpszFileName As String) As Boolean
-    Public Declare Function FtpSetCurrentDirectory Lib "wininet.dll" Alias "FtpSetCurrentDirectoryA" (ByVal hFtpSession As Long, ByVal lpszDirectory As String) As Boolean
+    Public Declare Function FtpFindFirstFile Lib "wininet.dll" Alias "FtpFindFirstFileA" (ByVal hFtpSession As IntPtr, ByVal lpszSearchFile As String, ByRef lpFindFileData As WIN32_FIND_DATA, ByVal dwFlags As Integer, ByVal dwContent As IntPtr) As IntPtr
+    Public Declare Function InternetOpen Lib "wininet.dll" Alias "InternetOpenA" (ByVal sAgent As String, ByVal lAccessType As Integer, ByVal sProxyName As String, ByVal sProxyBypass As String, ByVal lFlags As Integer) As IntPtr
+    Public Declare Function InternetCloseHandle Lib "wininet.dll" (ByVal hInet As IntPtr) As Integer
+    Public Declare Function InternetConnect Lib "wininet.dll" Alias "InternetConnectA" (ByVal hInternetSession As IntPtr, ByVal sServerName As String, ByVal nServerPort As Integer, ByVal sUserName As String, ByVal sPassWord As String, ByVal lService As Integer, ByVal lFlags As Integer, ByVal lContext As IntPtr) As IntPtr
+    Public Declare Function FtpRenameFile Lib "wininet.dll" Alias "FtpRenameFileA" (ByVal hFtpSession As IntPtr, ByVal sExisitingName As String, ByVal sNewName As String) As Boolean
+    Public Declare Function FtpGetFile Lib "wininet.dll" Alias "FtpGetFileA" (ByVal hFtpSession As IntPtr, ByVal lpszRemoteFile As String, ByVal lpszNewFile As String, ByVal fFailIfExists As Boolean, ByVal dwFlagsAndAttributes As Integer, ByVal dwFlags As Integer, ByVal dwContext As IntPtr) As Boolean
+    Public Declare Function FtpPutFile Lib "wininet.dll" Alias "FtpPutFileA" (ByVal hFtpSession As IntPtr, ByVal lpszLocalFile As String, ByVal lpszRemoteFile As String, ByVal dwFlags As Integer, ByVal dwContext As IntPtr) As Boolean
+    Public Declare Function FtpCreateDirectory Lib "wininet.dll" Alias "FtpCreateDirectoryA" (ByVal hFtpSession As IntPtr, ByVal lpszDirectory As String) As Boolean
+    Public Declare Function FtpDeleteFile Lib "wininet.dll" Alias "FtpDeleteFileA" (ByVal hFtpSession As IntPtr, ByVal lpszFileName As String) As Boolean
+    Public Declare Function FtpSetCurrentDirectory Lib "wininet.dll" Alias "FtpSetCurrentDirectoryA" (ByVal hFtpSession As IntPtr, ByVal lpszDirectory As String) As Boolean
 
     ''' <summary>
     ''' lpBuffer is a preallocated String that FormatMessage writes into. nSize gives its length in
     ''' characters.
     ''' </summary>
-    Public Declare Function FormatMessage Lib "kernel32" Alias "FormatMessageA" (ByVal dwFlags As Long, ByVal lpSource As Long, ByVal dwMessageId As Long, ByVal dwLanguageId As Long, ByVal lpBuffer As String, ByVal nSize As Long, ByVal Arguments As Long) As Long
+    Public Declare Function FormatMessage Lib "kernel32" Alias "FormatMessageA" (ByVal dwFlags As Integer, ByVal lpSource As IntPtr, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByVal lpBuffer As String, ByVal nSize As Integer, ByVal Arguments As IntPtr) As Integer
 
     ''' <summary>
     ''' Session handle from InternetOpen, shared by the whole module.
@@ -64,24 +66,24 @@ Module modFTPUploadV4
     ''' Two 32-bit halves of a count of 100-nanosecond intervals since 1 January 1601 UTC.
     ''' </summary>
     Public Structure FILETIME
-        Dim dwLowDateTime As Long
-        Dim dwHighDateTime As Long
+        Dim dwLowDateTime As Integer
+        Dim dwHighDateTime As Integer
     End Structure
     ''' <summary>
     ''' The full file size is nFileSizeHigh * 2^32 + nFileSizeLow. For example, High 1 and Low 0
     ''' give 4,294,967,296 bytes.
     ''' </summary>
     Public Structure WIN32_FIND_DATA
-        Dim dwFileAttributes As Long
+        Dim dwFileAttributes As Integer
         Dim ftCreationTime As FILETIME
         Dim ftLastAccessTime As FILETIME
         Dim ftLastWriteTime As FILETIME
-        Dim nFileSizeHigh As Long
-        Dim nFileSizeLow As Long
-        Dim dwReserved0 As Long
-        Dim dwReserved1 As Long
-        Dim cFileName As String
-        Dim cAlternate As String
+        Dim nFileSizeHigh As Integer
+        Dim nFileSizeLow As Integer
+        Dim dwReserved0 As Integer
+        Dim dwReserved1 As Integer
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=MAX_PATH)> Dim cFileName As String
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=14)> Dim cAlternate As String
     End Structure
 
     ''' <summary>
