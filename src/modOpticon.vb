@@ -239,8 +239,8 @@ Module modOpticon
     End Function
 
     ''' <summary>
-    ''' theResult is 0 on success, 1 when Init failed, and 2 when the device has no data. On any
-    ''' failure an empty collection is returned.
+    ''' theResult is 0 on success, 1 when Init failed, 2 when the device has no data, and 3 when
+    ''' reading failed. On any failure an empty collection is returned.
     ''' </summary>
     Public Function getBarcodes(ByVal commPort As Integer, ByRef theResult As Long) As clsCALRODORBarCodes
         Dim barCodes As New clsCALRODORBarCodes
@@ -286,6 +286,7 @@ Module modOpticon
                 ' before the next GetPacket.
                 For idx As Long = 0 To nNumberOfPackets - 1
                     lStatus = Opticon.csp2.GetPacket(cBarcode, idx)
+                    If lStatus <> 0 Then Continue For
 
                     Dim barCode As New clsCALRODORBarCode
                     barCode.barCodeSymbology = cBarcode.iId
@@ -304,7 +305,8 @@ Module modOpticon
 
         Catch err As Exception
             sResult = err.Message
-            Return barCodes
+            If theResult = 0 Then theResult = 3
+            Return New clsCALRODORBarCodes
         End Try
 
     End Function
