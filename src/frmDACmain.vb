@@ -44,7 +44,7 @@ Public Class frmDACmain
         End Set
     End Property
 
-    Private mfrmCALRODORSummary As frmCALRODORStart
+    Private mfrmCALRODORStart As frmCALRODORStart
     Private mfrmCALRODORHostConnect As frmCALRODORHostConnect
     Private mfrmCALRODORCollectDevice As frmCALRODORCollectDevice
     Private mfrmCALRODORModeSettings As frmCALRODORModeSettings
@@ -281,19 +281,19 @@ Public Class frmDACmain
             CloseForm(mintPrevForm)
             ' Child forms are created once and afterwards only hidden and shown, so each screen
             ' keeps its state between visits.
-            If mfrmCALRODORSummary Is Nothing Then
+            If mfrmCALRODORStart Is Nothing Then
                 'create new form
-                mfrmCALRODORSummary = New frmCALRODORStart
+                mfrmCALRODORStart = New frmCALRODORStart
                 'set a reference to this MDI form
-                mfrmCALRODORSummary.MdiParent = Me
+                mfrmCALRODORStart.MdiParent = Me
                 ' The child form is given the main status strip so it can post its own messages
                 ' there.
-                mfrmCALRODORSummary.mStatusBar = Me.StatusStrip1
+                mfrmCALRODORStart.mStatusBar = Me.StatusStrip1
             End If
             Me.Text = "" & gstrAppName & ""
-            ShowInFront(mfrmCALRODORSummary)
-            mfrmCALRODORSummary.Top = 0
-            mfrmCALRODORSummary.Left = 0
+            ShowInFront(mfrmCALRODORStart)
+            mfrmCALRODORStart.Top = 0
+            mfrmCALRODORStart.Left = 0
             mintCurrentForm = 1
         Catch Exc As Exception
             mstrError = Exc.Message
@@ -572,8 +572,8 @@ Public Class frmDACmain
                     mfrmCALRODORLabels.Height = Me.Height - 90
             End Select
             ' The summary form is resized on every resize, even while another screen is showing.
-            mfrmCALRODORSummary.Width = Me.Width - 20
-            mfrmCALRODORSummary.Height = Me.Height - 90
+            mfrmCALRODORStart.Width = Me.Width - 20
+            mfrmCALRODORStart.Height = Me.Height - 90
 
         Catch Exc As Exception
             mstrError = Exc.Message
@@ -587,8 +587,8 @@ Public Class frmDACmain
             ' The settings dialog is modal. After Save the Start screen is made anew, so that it
             ' loads the new settings; closed without Save, the main window closes as well.
             If frmCALRODORSettings.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                mfrmCALRODORSummary.Close()
-                mfrmCALRODORSummary = Nothing
+                mfrmCALRODORStart.Close()
+                mfrmCALRODORStart = Nothing
                 ViewSummary()
             Else
                 Me.Close()
