@@ -494,10 +494,6 @@ Public Class clsDOLabel
                 bm.Save(strImagePath, System.Drawing.Imaging.ImageFormat.Gif)
             End Try
 
-            ' DISPOSE OBJECTS
-            objGraphic.Dispose()
-            bm.Dispose()
-
             Return strImagePath
         Catch ex As Exception
             mstrError = ex.Message

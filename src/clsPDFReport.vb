@@ -319,10 +319,8 @@ Public Class clsPDFReport
             Using whiteBrush As SolidBrush = New SolidBrush(Color.White)
                 g.FillRectangle(whiteBrush, offset, offset, minimumwidth, height)
             End Using
-            Using pen As Pen = New Pen(Color.Black, 1)
-                mstrError = ""
-                Call Create3of9barcode(pstrQty, g, minimumwidth, height)
-            End Using
+            mstrError = ""
+            Call Create3of9barcode(pstrQty, g, minimumwidth, height)
             If mstrError.Length > 0 Then Return ""
 
             ' This time-of-day suffix, digits only, is used only if the first save throws. It
