@@ -458,8 +458,7 @@ Public Class clsCALRODORCustomers
                     strField = strLine.Substring(intStartScanPosition, obj.mintSlsmnNoLength)
                     obj.mstrSlsmnNo = strField.PadLeft(obj.mintSlsmnNoLength)
                 Catch ex As Exception
-                    strField = Mid(strLine, intStartScanPosition + 1)
-                    obj.mstrSlsmnNo = strField.PadRight(obj.mintSlsmnNoLength)
+                    obj.mstrSlsmnNo = Mid(strLine, intStartScanPosition + 1).PadRight(obj.mintSlsmnNoLength)
                 End Try
 
                 Me.Add(obj)
