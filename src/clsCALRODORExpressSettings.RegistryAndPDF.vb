@@ -129,7 +129,7 @@ Partial Public Class clsCALRODORExpressSettings
             encVD = Registry.GetValue(gstrHKEY, encVN, "")
 
             ' When the key is absent encVD is Nothing. DecryptNumbers then fails and hands it back
-            ' unchanged, so pstrVD comes back Nothing.
+            ' unchanged, so pstrVD is Nothing until the default below replaces it.
             pstrVD = RegistryDecrypt(encVD)
 
             If encVD Is Nothing Then
@@ -142,6 +142,7 @@ Partial Public Class clsCALRODORExpressSettings
                 End If
 
                 encVD = encDD
+                pstrVD = pstrDD
 
             ElseIf encVD = "" Then
 
@@ -150,6 +151,7 @@ Partial Public Class clsCALRODORExpressSettings
                 End If
 
                 encVD = encDD
+                pstrVD = pstrDD
 
             Else
                 encDD = encVD

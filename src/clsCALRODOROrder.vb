@@ -479,6 +479,8 @@ Public Class clsCALRODOROrder
                                 objSettings.SaveSettings()
                             End If
 
+                            ' Each order of the batch is a credit only when its own route says so.
+                            mstrOrderType = "O"
                             InternalLoadHeader(strBuffer)
                             shrOrderHeader = shrOrderHeader + 1 'We loaded the new order now we count how many lines to load
                         Case "I" 'Item
@@ -667,11 +669,9 @@ Public Class clsCALRODOROrder
                 strName = strName & strField
             End If
             If mstrOrderItemCnt = strNull Then
-                ' This reads the field mobjLines, not objLines, so it is Nothing unless objLines
-                ' was used first; the exception then ends the name early. Counts are computed only
-                ' while still strNull, so a later save of the same object keeps the earlier
-                ' counts.
-                mstrOrderItemCnt = mobjLines.Count()
+                ' Counts are computed only while still strNull, so a later save of the same object
+                ' keeps the earlier counts.
+                mstrOrderItemCnt = objLines.Count()
             End If
             strField = mstrOrderItemCnt
             ' PadLeft never shortens, so a count wider than its slot makes the filename longer.
@@ -685,10 +685,10 @@ Public Class clsCALRODOROrder
             End If
             If mstrOrderPieceCnt = strNull Then
                 intItems = 0
-                For i = 1 To mobjLines.Count
-                    If mobjLines.Item(i).mstrQty Is DBNull.Value Then
+                For i = 1 To objLines.Count
+                    If objLines.Item(i).mstrQty Is DBNull.Value Then
                     Else
-                        intItems = intItems + Val(mobjLines.Item(i).mstrQty)
+                        intItems = intItems + Val(objLines.Item(i).mstrQty)
                     End If
                 Next
                 mstrOrderPieceCnt = intItems

@@ -963,9 +963,9 @@ Public Class clsDOBarcodeRetail
     End Sub
 
     ''' <summary>
-    ''' Uses the same weighting as the EAN-8 routine: odd positions weigh 3 and even positions weigh
-    ''' 1. Example: "123456789012" gives (1+3+5+7+9+1)*3 + (2+4+6+8+0+2) = 100, so the check is 0
-    ''' and the result is "1234567890120".
+    ''' EAN-13 weighting: odd positions weigh 1 and even positions weigh 3. Example: "123456789012"
+    ''' gives (1+3+5+7+9+1) + (2+4+6+8+0+2)*3 = 92, so the check is 8 and the result is
+    ''' "1234567890128".
     ''' </summary>
     Public Sub CalculateCheckDigitEAN13(ByVal pstrNum As String, ByRef pstr13Dnum As String)
         Dim i, CheckSum As Integer
@@ -981,11 +981,11 @@ Public Class clsDOBarcodeRetail
             If pstrNum.Length = 12 Then
                 '--- Calculate checksum
                 For i = 1 To pstrNum.Length Step 2
-                    CheckSum = CheckSum + (Val(Mid(pstrNum, i, 1)) * 3)
+                    CheckSum = CheckSum + (Val(Mid(pstrNum, i, 1)))
                 Next
 
                 For i = 2 To pstrNum.Length Step 2
-                    CheckSum = CheckSum + (Val(Mid(pstrNum, i, 1)))
+                    CheckSum = CheckSum + (Val(Mid(pstrNum, i, 1)) * 3)
                 Next
 
                 CheckSum = CheckSum Mod 10

@@ -820,7 +820,7 @@ Public Class clsDOPDFReport
     Public Function PrintFooter() As Boolean
         Try
             Dim rc As RectangleF = objDoc.PageRectangle
-            rc.Y = rc.Bottom
+            rc.Y = rc.Bottom - objDoc.MeasureString(strFooterPageOf, CType(mobjFontFooter, Font), rc.Width).Height
             If blnFooterPageOf = True Then
                 RenderParagraph(strFooterPageOf, mobjFontFooter, rc, rc)
 

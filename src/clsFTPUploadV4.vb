@@ -421,7 +421,7 @@ Public Class clsFTPUploadV4
 #Region "CSV Report"
 
     ''' <summary>
-    ''' Lists the COPY folder under the CALRODOR folder, appends one clsDOUser per file to mobjUsers and
+    ''' Lists the COPY folder under the CALRODOR folder, puts one clsDOUser per file in mobjUsers and
     ''' prints them to C:\CALRODOR\Usage.pdf. The connection is closed before printing, and the printing
     ''' step's outcome does not change the return value.
     ''' </summary>
@@ -489,9 +489,8 @@ Public Class clsFTPUploadV4
             ' calls can pair a name with another file's details or run past the end of objFTPFile.
             objFTPFile = ftps.GetFileInfos()
 
-            If mobjUsers Is Nothing Then
-                mobjUsers = New clsDOUsers
-            End If
+            ' Each report lists its folder into a list of its own.
+            mobjUsers = New clsDOUsers
             For intFile = 0 To icFiles.Count - 1
                 'loop from available files
                 objUser = New clsDOUser
@@ -690,8 +689,7 @@ Public Class clsFTPUploadV4
 #Region "CSV Report"
 
     ''' <summary>
-    ''' Same steps as UsageReport, but lists the DEVICES folder and prints C:\CALRODOR\Device.pdf. It
-    ''' appends to the same mobjUsers.
+    ''' Same steps as UsageReport, but lists the DEVICES folder and prints C:\CALRODOR\Device.pdf.
     ''' </summary>
     Public Function DeviceReport(Optional ByVal pblnDebug As Boolean = False) As Boolean
         'start
@@ -752,9 +750,8 @@ Public Class clsFTPUploadV4
             icFiles = ftps.GetFiles()
             objFTPFile = ftps.GetFileInfos()
 
-            If mobjUsers Is Nothing Then
-                mobjUsers = New clsDOUsers
-            End If
+            ' Each report lists its folder into a list of its own.
+            mobjUsers = New clsDOUsers
             For intFile = 0 To icFiles.Count - 1
                 'loop from available files
                 objUser = New clsDOUser

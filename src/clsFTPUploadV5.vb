@@ -451,6 +451,11 @@ Public Class clsFTPUploadV5
             End If
             ' Deletion is done only in the OUT subfolder under the CALRODOR folder.
             blnReturn = mftp.ChangeRemoteDir("OUT")
+            If Not blnReturn Then
+                mstrMessage &= "Couldn't Change to Remote Directory: OUT" & vbCrLf
+                mstrMessageDetail = mftp.LastErrorText
+                Exit Try
+            End If
             blnReturn = mftp.DeleteRemoteFile(pstrFile)
             If Not blnReturn Then
                 mstrMessage &= "failed to delete file, review message detail for error. "

@@ -1061,8 +1061,7 @@ Public Class frmCALRODORLabels
             '-- set the report properties...
 
             mobjPDF.objSheet = mclsLabels.objSelectedLabel
-            ' The single-label page uses the sheet's page size, while the batch path uses the
-            ' label size. Landscape is chosen when the page is wider than tall, or else when the
+            ' Landscape is chosen when the sheet's page is wider than tall, or else when the
             ' label is.
             mobjPDF.SetPageSize(objLabels.objSelectedLabel.sngPgWidth, objLabels.objSelectedLabel.sngPgHeight)
 
@@ -1377,7 +1376,7 @@ Public Class frmCALRODORLabels
             mobjPDF.objSheet = mclsLabels.objSelectedLabel
             ' Both orientation checks below run independently, and either one switches to
             ' landscape.
-            mobjPDF.SetPageSize(objLabels.objSelectedLabel.sngLabWidth, objLabels.objSelectedLabel.sngLabHeight)
+            mobjPDF.SetPageSize(objLabels.objSelectedLabel.sngPgWidth, objLabels.objSelectedLabel.sngPgHeight)
 
             '--  Note:   This allows for customizations where the page width set is less
             '--          than the page height.  The orientation will be changed to landscape.

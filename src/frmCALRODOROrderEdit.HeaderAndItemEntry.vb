@@ -452,6 +452,7 @@ Partial Public Class frmCALRODOROrderEdit
                     'inactive item
                     MsgBox("This item is inactive and cannot added.")
                     PlayBeep()
+                    mobjItem = Nothing
                     txtItemNo.Select(0, txtItemNo.Text.Length)
                     txtItemNo.Focus()
                     Exit Sub
@@ -472,6 +473,7 @@ Partial Public Class frmCALRODOROrderEdit
                         'inactive item
                         MsgBox("This item is inactive and cannot added.")
                         PlayBeep()
+                        mobjItem = Nothing
                         txtItemNo.Select(0, txtItemNo.Text.Length)
                         txtItemNo.Focus()
                         Exit Sub
@@ -726,11 +728,12 @@ Partial Public Class frmCALRODOROrderEdit
 
             End If
             ' This runs on every path, including a declined or failed merge, so the typed item and
-            ' quantity are always cleared.
+            ' quantity are always cleared, and the item is taken only once.
             Call RefreshGrid()
             txtItemNo.Text = ""
             txtQty.Text = ""
             lblItemDescription.Text = ""
+            mobjItem = Nothing
 
         Catch ex As Exception
             mstrError = ex.Message

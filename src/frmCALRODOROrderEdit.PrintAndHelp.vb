@@ -300,7 +300,8 @@ Partial Public Class frmCALRODOROrderEdit
 
     ''' <summary>
     ''' Prints the grid rows as a fixed four-column table: item at the left margin (width 40),
-    ''' description at 60 (width 250), unit at 310 (width 40) and quantity at 360 (width 40).
+    ''' description at 60 (width 250), unit at 310 (width 40) and quantity at 360 (width 40). The
+    ''' table takes the page's width, so rows that pass sngPageHeightAdj go on a new page.
     ''' </summary>
     Private Function LoadDataFromUI(ByVal pdgLines As DataGridView) As Boolean
         Dim intPage As Integer
@@ -408,7 +409,9 @@ Partial Public Class frmCALRODOROrderEdit
                 objSettings.SetText(strQty, intPage, intQtyX, sngY, intColWidthQty, objSettings.objPDF.objFont.Height, "R")
 
 
-                sngX = objSettings.objPDF.sngPageLeftMargin
+                ' The table takes the page's width, so the rows count as already in the second
+                ' column, and a full page starts a new one.
+                sngX = 300
                 sngY += 12
 
             Next

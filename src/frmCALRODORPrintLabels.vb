@@ -248,7 +248,7 @@ Public Class frmCALRODORPrintLabels
             mobjPDF.intItems = intTotal
             mobjPDF.PrintDocmentInfo()
             mobjPDF.objSheet = mclsLabels.objSelectedLabel
-            mobjPDF.SetPageSize(objLabels.objSelectedLabel.sngLabWidth, objLabels.objSelectedLabel.sngLabHeight)
+            mobjPDF.SetPageSize(objLabels.objSelectedLabel.sngPgWidth, objLabels.objSelectedLabel.sngPgHeight)
             If mobjPDF.sngPageHeight < mobjPDF.sngPageWidth Then
                 mobjPDF.objDoc.Landscape = True
             End If

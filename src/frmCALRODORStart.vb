@@ -312,9 +312,9 @@ Public Class frmCALRODORStart
             End If
             If objSettings.intScanType = modDACglobals.enumScanType.inteTextFile Then
                 tmrTickerLoad.Interval = 10000
-                ' The timer is enabled for the Text scan type without reading chkAutoLoad.
-                ' Unchecking the box therefore lasts only until the next refresh.
-                tmrTickerLoad.Enabled = True
+                ' The timer runs for the Text scan type while chkAutoLoad is checked, so an
+                ' unchecked box stays in force across refreshes.
+                tmrTickerLoad.Enabled = chkAutoLoad.Checked
                 chkAutoLoad.Visible = True
                 btnTelxon.Visible = False
             ElseIf objSettings.intScanType = modDACglobals.enumScanType.inteTelxon Then

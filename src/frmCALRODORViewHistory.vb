@@ -600,10 +600,9 @@ Public Class frmCALRODORViewHistory
         'Function errors will return to the calling event
         Try
 
-            ' With no current row, the last grid row is chosen. mintSelOrderRow survives grid
-            ' reloads, so an index beyond the new row count makes Rows() throw, and the function
-            ' returns False with the message in mstrError.
-            If mintSelOrderRow < 0 Then mintSelOrderRow = dgOrders.Rows.Count - 1
+            ' With no current row, or one past the end after a delete or a reload, the last grid
+            ' row is chosen.
+            If mintSelOrderRow < 0 OrElse mintSelOrderRow >= dgOrders.Rows.Count Then mintSelOrderRow = dgOrders.Rows.Count - 1
 
             Dim pintSelOrderRow As Integer = mintSelOrderRow
 

@@ -309,6 +309,12 @@ Public Class HostConnectTests
         Assert.True(File.Exists(Host("OUT/001234B.LBL")))
         Assert.False(blnDownloaded)
         Assert.StartsWith("Download of /QDLS/CALRODOREXP/OUT/NOSUCH.DAT", strError)
+
+        ' Without an OUT folder, the file of that name in the folder above it stays.
+        Run("mv", Host("OUT") & " " & Host("OUT.gone"))
+        PutOnHost("001234B.LBL", "labels")
+        Licensed(Sub() Assert.False(DeleteBatch("001234B.LBL", strLog, strError)))
+        Assert.True(File.Exists(Host("001234B.LBL")))
     End Sub
 
     <Fact>

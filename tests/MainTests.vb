@@ -412,13 +412,23 @@ Public Class MainTests
     Public Sub AutoLoadTurnsTheTextFileIntoHeldOrders()
         objSettings.intScanType = enumScanType.inteTextFile
         objSettings.intLastOrderNumber = 45
-        OpenMain()
+        Dim frmMain As frmDACmain = OpenMain()
         Assert.True(Start.chkAutoLoad.Visible)
-        File.WriteAllText(objSettings.strPathFileLoadText, OrderLines("123456"))
+        ' A credit order (route CR...) and then an order.
+        File.WriteAllText(objSettings.strPathFileLoadText, OrderLines("123456").Replace("121526      ", "121526CR    ") & OrderLines("123456"))
+        ' Unchecked, it stays off when the screen is entered again.
+        Start.chkAutoLoad.Checked = False
+        frmMain.ViewHistoryToolStripMenuItem.PerformClick()
+        OpenForm(Of frmCALRODORViewHistory)().btnCancel.PerformClick()
+        Pump()
+        Start.tmrTickerLoad.Interval = 100
+        Pump(500)
+        Assert.True(File.Exists(objSettings.strPathFileLoadText))
+        Start.chkAutoLoad.Checked = True
         Assert.True(WaitFor(Function() Not File.Exists(objSettings.strPathFileLoadText)))
         Pump()
-        Assert.StartsWith("H001234000046O", Orders())
-        Assert.Equal("false:000046", Rows(Start.dgOrders))
+        Assert.Matches("^H001234000046C\w+\.ORD,H001234000047O", Orders())
+        Assert.Equal("false:000047,false:000046", Rows(Start.dgOrders))
     End Sub
 
     <Fact>

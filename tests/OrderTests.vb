@@ -219,6 +219,9 @@ Public Class OrderTests
                 Line(f, "9999")
                 Assert.Equal("005678/0x2", Lines(f.dgLines))
                 Assert.Contains("This item is inactive and cannot added.", Messages)
+                f.txtQty.Text = "1"
+                Enter(f.txtQty)
+                Assert.Equal("005678/0x2", Lines(f.dgLines))
                 f.cboOrderType.SelectedItem = "Credit"
                 Line(f, "9999")
                 Assert.Equal("005678/0x2,009999/0x1", Lines(f.dgLines))
@@ -345,6 +348,8 @@ Public Class OrderTests
                 f.cboOrderType.SelectedItem = "Labels"
                 Line(f, "1234")
                 Line(f, "5678")
+                Enter(f.txtItemNo)
+                Assert.Equal("001234/0x1,005678/0x1", Lines(f.dgLines))
             End Sub)
         Assert.Contains("I005678", OrdText(Orders(objSettings.strLocalExportPath).Single))
     End Sub
@@ -409,6 +414,9 @@ Public Class OrderTests
 
     <Fact>
     Public Sub ReceiptSavesTheOrderAndWritesThePdf()
+        ' An order with more lines than a page holds.
+        Directory.CreateDirectory(objSettings.strLocalExportPath)
+        File.WriteAllText(objSettings.strLocalExportPath & "\X000100000040O06000060.ORD", Ord("000100", Enumerable.Range(100001, 60).Select(Function(i) "I" & i & "       001+ 0000000  ").ToArray()))
         Dim st = Start()
         objSettings.blnEnableOrderPrinting = True
         Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
@@ -417,8 +425,15 @@ Public Class OrderTests
                 Line(f, "1234", "2")
                 f.btnPrint.PerformClick()
             End Sub)
-        Assert.Equal({"X000100000042O00100002.ORD"}, Orders(objSettings.strLocalExportPath))
+        Assert.Equal({"X000100000040O06000060.ORD", "X000100000042O00100002.ORD"}, Orders(objSettings.strLocalExportPath))
         Assert.StartsWith("%PDF", File.ReadAllText(gstrCALRODORPath & "/CALRODORExpressOrder.pdf"))
+
+        ' Its lines go on to a second page.
+        st.dgOrders.CurrentCell = st.dgOrders.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(2).Value) = "000040").Cells(2)
+        Run(Of frmCALRODOROrderEdit)(Sub() st.btnEdit.PerformClick(), Sub(f) f.btnPrint.PerformClick())
+        Using objPdf = PdfSharpCore.Pdf.IO.PdfReader.Open(gstrCALRODORPath & "/CALRODORExpressOrder.pdf", PdfSharpCore.Pdf.IO.PdfDocumentOpenMode.ReadOnly)
+            Assert.Equal(2, objPdf.PageCount)
+        End Using
     End Sub
 
     <Fact>
@@ -448,18 +463,23 @@ Public Class OrderTests
     <Fact>
     Public Sub OrderLabelsPdfKeepsItsTitleAndTheLabelsOrientation()
         Directory.CreateDirectory(objSettings.strLabelSheetPath)
-        File.WriteAllText(objSettings.strLabelSheetPath & "\Wide.xml", "<root><Dialog>DOLabel</Dialog><PathFile/><Description>Wide</Description><PgHeight>11</PgHeight><PgWidth>8.5</PgWidth>" &
+        Dim strWide As String = "<root><Dialog>DOLabel</Dialog><PathFile/><Description>Wide</Description><PgHeight>11</PgHeight><PgWidth>8.5</PgWidth>" &
             "<Rows>1</Rows><Cols>1</Cols><RowSpace>0</RowSpace><ColSpace>0</ColSpace><LabHeight>1</LabHeight><LabWidth>3</LabWidth><MarTop>0</MarTop><MarBottom>0</MarBottom>" &
-            "<MarLeft>0</MarLeft><MarRight>0</MarRight><PrintLabelMargin>false</PrintLabelMargin><PrintPageMargin>false</PrintPageMargin></root>")
+            "<MarLeft>0</MarLeft><MarRight>0</MarRight><PrintLabelMargin>false</PrintLabelMargin><PrintPageMargin>false</PrintPageMargin></root>"
+        ' A wide label on a portrait sheet, then labels taller than wide on a landscape sheet.
+        Dim strTallOnLandscape As String = strWide.Replace("<PgHeight>11</PgHeight><PgWidth>8.5</PgWidth>", "<PgHeight>8.5</PgHeight><PgWidth>11</PgWidth>").Replace("<LabHeight>1</LabHeight><LabWidth>3</LabWidth>", "<LabHeight>3</LabHeight><LabWidth>1</LabWidth>")
         Dim st = Start()
-        Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
-            Sub(f)
-                Line(f, "1234")
-                Run(Of frmCALRODORPrintLabels)(Sub() f.btnPrintLabels.PerformClick(), Sub(d) d.btnLabels.PerformClick())
-            End Sub)
-        Using objPdf = PdfSharpCore.Pdf.IO.PdfReader.Open(objSettings.strLocalImportPath & "\DEOrderLabels42.pdf", PdfSharpCore.Pdf.IO.PdfDocumentOpenMode.ReadOnly)
-            Assert.Equal({"Labels", "792 x 612"}, {objPdf.Info.Title, objPdf.Pages(0).Width.Point & " x " & objPdf.Pages(0).Height.Point})
-        End Using
+        For Each strSheet As String In {strWide, strTallOnLandscape}
+            File.WriteAllText(objSettings.strLabelSheetPath & "\Wide.xml", strSheet)
+            Run(Of frmCALRODOROrderEdit)(Sub() st.btnNew.PerformClick(),
+                Sub(f)
+                    Line(f, "1234")
+                    Run(Of frmCALRODORPrintLabels)(Sub() f.btnPrintLabels.PerformClick(), Sub(d) d.btnLabels.PerformClick())
+                End Sub)
+            Using objPdf = PdfSharpCore.Pdf.IO.PdfReader.Open(objSettings.strLocalImportPath & "\DEOrderLabels42.pdf", PdfSharpCore.Pdf.IO.PdfDocumentOpenMode.ReadOnly)
+                Assert.Equal({"Labels", "792 x 612"}, {objPdf.Info.Title, objPdf.Pages(0).Width.Point & " x " & objPdf.Pages(0).Height.Point})
+            End Using
+        Next
     End Sub
 
     <Fact>
@@ -514,6 +534,7 @@ Public Class OrderTests
         Assert.True(ShowsInFull(h.dgOrders, "Filename"))
         h.btnDelete.PerformClick()
         Assert.Equal({"X000200000031O00200007.ORD"}, Orders(objSettings.strLocalSavePath))
+        Run(Of frmCALRODOROrderView)(Sub() h.btnView.PerformClick(), Sub(v) Assert.Equal("000200:BETA", v.lblCustomer.Text.Trim))
         Answer = DialogResult.OK
         h.btnDeleteAll.PerformClick()
         Assert.Empty(Orders(objSettings.strLocalSavePath))

@@ -18,6 +18,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub FreshMachineOpensInitialSettingsThenSavedSettingsOpenTheMainWindow()
+        Assert.True(objSettings.strError = "", objSettings.strError)
         Dim blnSettingsShown As Boolean = False
         RunProgram(Sub()
                        Dim frmSettings = OpenForm(Of frmCALRODORSettings)()
