@@ -207,9 +207,8 @@ Public Class clsDOPDFReport
         End Set
     End Property
     ''' <summary>
-    ''' The order matters. The margin setters must run before the label width and height setters,
-    ''' because those setters subtract the current page margins. Page width and height come first,
-    ''' so each margin setter recomputes the printable area from the sheet's page size.
+    ''' The order matters. Page width and height come first, so each margin setter recomputes the
+    ''' printable area from the sheet's page size.
     ''' </summary>
     Private Function SetSheetProperties() As Boolean
         Try
@@ -359,12 +358,10 @@ Public Class clsDOPDFReport
             sngLabelWidth = msngLWinches
         End Get
         Set(ByVal Value As Single)
-            ' After this runs, the border width used by PrintLabelBorders is the label width less
-            ' both page side margins. With the defaults that is 139.5 − 9 − 9 = 121.5 points.
-            ' Until then it equals the full label width.
+            ' The border width used by PrintLabelBorders is the full label width.
             msngLWinches = Value
             msngLW = msngLWinches * msngDPI
-            msngLWadj = msngLW - msngRM - msngLM
+            msngLWadj = msngLW
         End Set
     End Property
     Property sngLabelHeight() As Single
@@ -372,10 +369,9 @@ Public Class clsDOPDFReport
             sngLabelHeight = msngLHinches
         End Get
         Set(ByVal Value As Single)
-            ' With the defaults, the border height becomes 81 − 18 − 13.5 = 49.5 points.
             msngLHinches = Value
             msngLH = msngLHinches * msngDPI
-            msngLHadj = msngLH - msngTM - msngBM
+            msngLHadj = msngLH
         End Set
     End Property
     ''' <summary>
@@ -653,6 +649,7 @@ Public Class clsDOPDFReport
                     sngY = sngY + msngLH + msngRS
                 Next
             End If
+            PrintLabelBorders = True
         Catch excp As Exception
             mstrError = excp.Message
             PrintLabelBorders = False
@@ -701,7 +698,7 @@ Public Class clsDOPDFReport
                     ' LoadLabelData writes into the shared mobjLabelData and hands it back through
                     ' objData. Each cell overwrites the previous one, so the label must be drawn
                     ' before the next load.
-                    LoadLabelData(objItem, objData, pstrBCUnit, strPrice)
+                    If LoadLabelData(objItem, objData, pstrBCUnit, strPrice) = False Then Throw New Exception(mstrError)
                     ' This draws into mobjDoc directly rather than through objDoc, so the document
                     ' must already exist.
                     objBarcode.PrintRetailLabel(mobjDoc, rc, mobjSheet, objData, True)
@@ -714,6 +711,7 @@ Public Class clsDOPDFReport
                 sngY = sngY + msngLH + msngRS
 
             Next
+            PrintLabelData = True
         Catch excp As Exception
             mstrError = excp.Message
             PrintLabelData = False
@@ -852,14 +850,14 @@ Public Class clsDOPDFReport
     ''' <summary>
     ''' The box sits sngFooterInfoH + sngFooterInfoY above the rectangle's height. For example, a
     ''' 792-point rectangle from Y = 0 gives 792 − 25 − 20 = 747. The text is drawn only when
-    ''' blnFooterPageOf is set.
+    ''' blnPrintInfo is set.
     ''' </summary>
     Public Function PrintFooterInfo(ByVal pintPage As Integer) As Boolean
         Try
             Dim rc As RectangleF = objDoc.PageRectangle
             rc.X = rc.X + sngFooterInfoX
             rc.Y = rc.Height - sngFooterInfoH - sngFooterInfoY
-            If blnFooterPageOf = True Then
+            If blnPrintInfo = True Then
                 RenderParagraph(strFooterInfo, mobjFontFooter, rc, rc)
 
             End If
@@ -1120,8 +1118,9 @@ Public Class clsDOPDFReport
                 intItem = 999999
             End Try
 
-            LoadLabelData(objItem, objData, pstrBCUnit, pstrPrice)
+            If LoadLabelData(objItem, objData, pstrBCUnit, pstrPrice) = False Then Throw New Exception(mstrError)
             objBarcode.PrintRetailLabel(mobjDoc, rc, mobjSheet, objData, True)
+            PrintLabelData = True
         Catch excp As Exception
             mstrError = excp.Message
             PrintLabelData = False

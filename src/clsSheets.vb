@@ -543,8 +543,8 @@ Public Class clsDOOrderSheet
                 For Each col As DataColumn In table.Columns
                     ' Values are written without quoting, using the current culture's formatting,
                     ' so a comma inside a text value, or a decimal comma in PRICE (1.5 as "1,5"),
-                    ' adds a field and the file no longer reloads.
-                    builder.Append(sep).Append(row(col.ColumnName))
+                    ' adds a field and the file no longer reloads. An empty number is written as 0.
+                    builder.Append(sep).Append(If(IsDBNull(row(col.ColumnName)) AndAlso col.DataType IsNot GetType(String), 0, row(col.ColumnName)))
                     sep = sepChar
                 Next
                 writer.WriteLine(builder.ToString())

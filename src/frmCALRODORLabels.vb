@@ -1036,7 +1036,7 @@ Public Class frmCALRODORLabels
                 Exit Sub
             End If
 
-            PrintSingleLabel()
+            If Not PrintSingleLabel() Then MsgBox(mstrError)
         Catch ex As Exception
 
         End Try
@@ -1335,7 +1335,7 @@ Public Class frmCALRODORLabels
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         Try
 
-            PrintLabelBatch(dgItems)
+            If Not PrintLabelBatch(dgItems) Then MsgBox(mstrError)
             ' The batch file is moved to the saved folder after every print call, whatever
             ' PrintLabelBatch returns.
             MoveToSavedLocation()
@@ -1409,15 +1409,17 @@ Public Class frmCALRODORLabels
                 ' column 1, price in column 3). Every batch row prints the unit-2 barcode.
                 mobjPDF.PrintLabelData(i1, pdg.DataSource, 2)
 
-                ' These logo settings are outside any Try. A text box value that does not convert
-                ' to Single ends the whole batch with False, whereas the single-label path skips
-                ' only the logo.
+                ' These logo settings are outside any Try. When the logo is printed, a text box
+                ' value that does not convert to Single ends the whole batch with False, whereas
+                ' the single-label path skips only the logo.
                 mobjPDF.strLogoFile = txtLogoFilename.Text
                 mobjPDF.blnPrintLogo = chkPrintLogo.Checked
-                mobjPDF.sngLogoX = txtLogoPosX.Text
-                mobjPDF.sngLogoY = txtLogoPosY.Text
-                mobjPDF.sngLogoW = txtLogoWidth.Text
-                mobjPDF.sngLogoH = txtLogoHeight.Text
+                If chkPrintLogo.Checked Then
+                    mobjPDF.sngLogoX = txtLogoPosX.Text
+                    mobjPDF.sngLogoY = txtLogoPosY.Text
+                    mobjPDF.sngLogoW = txtLogoWidth.Text
+                    mobjPDF.sngLogoH = txtLogoHeight.Text
+                End If
                 mobjPDF.PrintLabelLogo(i1, mobjPDF.intItems)
 
                 mobjPDF.blnFooterPageOf = False
@@ -1578,7 +1580,7 @@ Public Class frmCALRODORLabels
     Private Sub btnPrintSaved_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintSaved.Click
         Try
             ' A reprint leaves the saved batch in place.
-            PrintLabelBatch(dgSaved)
+            If Not PrintLabelBatch(dgSaved) Then MsgBox(mstrError)
         Catch ex As Exception
 
         End Try

@@ -283,6 +283,7 @@ Public Class frmCALRODORPrintLabels
             Return True
         Catch ex As Exception
             mstrError = ex.Message
+            MsgBox("***Error: " & mstrError)
             Return False
         End Try
     End Function

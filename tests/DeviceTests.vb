@@ -323,11 +323,12 @@ Public Class DeviceTests
                         intNew = f.dgOS.Rows.Count
                         f.cboOSDisplay.SelectedIndex = 0 ' ALL
                         CType(f.dgOS.DataSource, DataTable).Rows(0)("QTY") = 6
+                        f.dgOS.Rows(1).Cells("QTY").Value = DBNull.Value ' a quantity cleared
                         f.btnSave.PerformClick()
                     End Sub)
         Assert.Equal({"WEEK1.OSH"}, colSheets)
         Assert.Equal({2, 1, 1}, {intCur, intDis, intNew})
-        Assert.Equal("1,123456,Widget,5,10,4,1,2,6", File.ReadAllLines(strSheet)(1))
+        Assert.Equal({"1,123456,Widget,5,10,4,1,2,6", "2,200001,Gadget,0,0,3,1,1,0"}, File.ReadAllLines(strSheet).Skip(1).Take(2))
     End Sub
 
     <Fact>

@@ -119,7 +119,7 @@ Public Class LabelTests
         Return strLogo
     End Function
 
-    Private Class PdfSheet
+    Friend Class PdfSheet
         Public Width, Height As Double
         Public Title As String
         ''' <summary>Text drawn: the text, x, and its baseline from the page top.</summary>
@@ -135,7 +135,7 @@ Public Class LabelTests
     End Class
 
     ''' <summary>Reads back what a saved PDF draws on each page (as PdfSharpCore writes it).</summary>
-    Private Shared Function ReadPdf(ByVal pstrFile As String) As List(Of PdfSheet)
+    Friend Shared Function ReadPdf(ByVal pstrFile As String) As List(Of PdfSheet)
         Dim colPages As New List(Of PdfSheet)
         Using objDoc As PdfDocument = PdfReader.Open(pstrFile, PdfDocumentOpenMode.ReadOnly)
             For Each objPage As PdfPage In objDoc.Pages
@@ -288,6 +288,12 @@ Public Class LabelTests
                      colRetail.Select(Function(t) Tuple.Create(Math.Round(t.Item2), Math.Round(t.Item3 - 11.0))))
         Assert.Equal(4, pages(0).Find("Shelf Bracket").Count)
         Assert.Equal(4, pages(0).Images.Count)
+
+        ' a PDF that can't be written is reported
+        File.Delete(objSettings.strLocalImportPath & "\DERetailLabels.pdf")
+        Directory.CreateDirectory(objSettings.strLocalImportPath & "\DERetailLabels.pdf")
+        Handle(frm, "btnPrintSingle_Click")
+        Assert.Single(Messages, Function(s) s.Contains("DERetailLabels.pdf"))
     End Sub
 
     <Fact>
@@ -376,6 +382,7 @@ Public Class LabelTests
         PutBatch(objSettings.strLabelAutoBatchesPath, "001234A1.LBL", "H001234", "I123456" & "12 PK".PadRight(10) & "4.50".PadLeft(8), "I123456" & "".PadRight(10) & "1.25".PadLeft(8))
         frm.TabControl1.SelectedTab = frm.TabPage1
         Handle(frm, "loadBatches")
+        frm.txtLogoPosX.Text = "" ' not used while the logo is off
 
         Dim dt As DataTable = frm.dgItems.DataSource
         Assert.Equal({"I|123456|12 PK     |    4.50", "I|123456|          |    1.25"}, dt.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
@@ -391,6 +398,14 @@ Public Class LabelTests
         Assert.True(File.Exists(objSettings.strLabelAutoBatchesSavePath & "\001234A1.LBL"))
         Assert.False(File.Exists(objSettings.strLabelAutoBatchesPath & "\001234A1.LBL"))
         Assert.Empty(frm.cboLabelBatches.Items)
+
+        ' a PDF that can't be written is reported
+        PutBatch(objSettings.strLabelAutoBatchesPath, "001234A2.LBL", "I123456" & "".PadRight(10) & "1.25".PadLeft(8))
+        File.Delete(objSettings.strLocalImportPath & "\DERetailLabels.pdf")
+        Directory.CreateDirectory(objSettings.strLocalImportPath & "\DERetailLabels.pdf")
+        Handle(frm, "loadBatches")
+        Handle(frm, "btnPrint_Click")
+        Assert.Single(Messages, Function(s) s.Contains("DERetailLabels.pdf"))
     End Sub
 
     <Fact>
@@ -440,6 +455,11 @@ Public Class LabelTests
         Handle(frm, "btnPrintSaved_Click")
         Assert.Single(ReadPdf(objSettings.strLocalImportPath & "\DERetailLabels.pdf")(0).Find("4.50"))
         Assert.True(File.Exists(objSettings.strLabelAutoBatchesSavePath & "\001234A1.LBL"))
+        ' a PDF that can't be written is reported
+        File.Delete(objSettings.strLocalImportPath & "\DERetailLabels.pdf")
+        Directory.CreateDirectory(objSettings.strLocalImportPath & "\DERetailLabels.pdf")
+        Handle(frm, "btnPrintSaved_Click")
+        Assert.Single(Messages, Function(s) s.Contains("DERetailLabels.pdf"))
 
         Handle(frm, "btnDelSaved_Click")
         Assert.False(File.Exists(objSettings.strLabelAutoBatchesSavePath & "\001234A1.LBL"))

@@ -453,11 +453,18 @@ Public Class OrderTests
                         Assert.Equal({"Three across", "1"}, {d.lblSheet.Text, d.dgItems.Rows.Count.ToString})
                         d.btnView.PerformClick()
                         d.btnLabels.PerformClick()
+                        ' a PDF that can't be written is reported
+                        File.Move(objSettings.strLocalImportPath & "\DEOrderLabels42.pdf", objSettings.strLocalImportPath & "\Kept.pdf")
+                        Directory.CreateDirectory(objSettings.strLocalImportPath & "\DEOrderLabels42.pdf")
+                        d.btnLabels.PerformClick()
+                        Assert.True(WaitFor(Function() Messages.Any(Function(s) s.StartsWith("***Error: "))))
                     End Sub)
             End Sub)
-        For Each strPdf In {"DEBlankLabels.pdf", "DEOrderLabels42.pdf"}
+        For Each strPdf In {"DEBlankLabels.pdf", "Kept.pdf"}
             Assert.StartsWith("%PDF", File.ReadAllText(objSettings.strLocalImportPath & "\" & strPdf))
         Next
+        ' each label's border is the whole label, 2.625 x 1 inches, from the page margins
+        Assert.Equal({13.5, 36, 189, 72}, LabelTests.ReadPdf(objSettings.strLocalImportPath & "\DEBlankLabels.pdf")(0).Boxes(1))
     End Sub
 
     <Fact>
