@@ -728,7 +728,7 @@ Public Class clsDOPDFReport
                     For iC = 1 To mintCols
                         ' With >, drawing stops only once intPrint passes mintItems. For example,
                         ' mintItems = 3 gives logos in cells 0 to 3, four in all.
-                        If intPrint > mintItems Then Exit Function
+                        If intPrint > mintItems Then Return True
                         Try
                             PrintLogo(sngX, sngY, msngLW, msngLH)
                         Catch excp As Exception
@@ -742,6 +742,7 @@ Public Class clsDOPDFReport
                     sngY = sngY + msngLH + msngRS
                 Next
             End If
+            PrintLabelLogo = True
         Catch excp As Exception
             mstrError = excp.Message
             PrintLabelLogo = False
@@ -763,7 +764,7 @@ Public Class clsDOPDFReport
                     For iC = 1 To mintCols
                         ' With >=, a part-filled last page gets logos only on filled cells. A
                         ' count larger than the sheet is capped by the grid loops.
-                        If intPrint >= intPages Then Exit Function
+                        If intPrint >= intPages Then Return True
                         Try
                             PrintLogo(sngX, sngY, msngLW, msngLH)
                         Catch excp As Exception
@@ -777,6 +778,7 @@ Public Class clsDOPDFReport
                     sngY = sngY + msngLH + msngRS
                 Next
             End If
+            PrintLabelLogo = True
         Catch excp As Exception
             mstrError = excp.Message
             PrintLabelLogo = False
@@ -1079,6 +1081,7 @@ Public Class clsDOPDFReport
                 sngY = sngY + msngLH + msngRS
 
             Next
+            PrintLabelData = True
         Catch excp As Exception
             mstrError = excp.Message
             PrintLabelData = False
